@@ -214,7 +214,7 @@ Public Class MainForm
     Private Sub miGroupDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miGroupDelete.Click
         If Me.cvContacts.SelectedGroup Is Nothing Then Return
 
-        Dim result As DialogResult = MessageBox.Show(String.Format("Are you sure you want to delete the group ""{0}"" from your contact list?", Me.cvContacts.SelectedContact.GetViewableName, Me.cvContacts.SelectedContact.PassportName), Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+        Dim result As DialogResult = MessageBox.Show(String.Format("Are you sure you want to delete the group ""{0}"" from your contact list?", Me.cvContacts.SelectedGroup.Name), Application.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
         If result = Windows.Forms.DialogResult.Yes Then
             Me._msgrClient.ContactList.GroupDelete(Me.cvContacts.SelectedGroup)
         End If

@@ -12,7 +12,7 @@ Public Class NotificationPopup
     Enum PopupNotificationType
         ContactSignedIn
         InitialEmailCount
-        NewEmail
+        NewEmailReceived
         NewMessage
     End Enum
 
@@ -20,6 +20,14 @@ Public Class NotificationPopup
         InitializeComponent()
 
         Me._notifType = notificationType
+
+        ' The layout comes from the designer: the full form height, a title bar across the top
+        ' above lbMessage, and a 16x16 icon inside a small padding.
+        Me._formHeight = Me.Height
+        Me._titleBarBounds = New Rectangle(0, 0, Me.ClientSize.Width, Me.lbMessage.Top)
+        Me._titleBarPadding = New Padding(4)
+        Me._iconSize = New Size(16, 16)
+        Me._isExpanding = True
 
         Me.Text = Application.ProductName
 

@@ -62,15 +62,15 @@ Public NotInheritable Class WinApi
     Public Delegate Function ConsoleCtrlHandlerDelegate(ByVal ctrlEventType As ConsoleControlEventType) As Boolean
 
     ''' <summary>
-    ''' Values follow the native control event codes; 3 and 4 are unused, so CtrlLogOff is set to 5
-    ''' and CtrlShutdown follows as 6.
+    ''' Values follow the native control event codes; 3 and 4 are unused, so CTRL_LOGOFF_EVENT is set
+    ''' to 5 and CTRL_SHUTDOWN_EVENT follows as 6.
     ''' </summary>
     Public Enum ConsoleControlEventType As Integer
-        CtrlC
-        CtrlBreak
-        CtrlClose
-        CtrlLogOff = 5
-        CtrlShutdown
+        CTRL_C_EVENT
+        CTRL_BREAK_EVENT
+        CTRL_CLOSE_EVENT
+        CTRL_LOGOFF_EVENT = 5
+        CTRL_SHUTDOWN_EVENT
     End Enum
 
 #End Region
