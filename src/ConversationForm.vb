@@ -178,6 +178,18 @@ Public Class ConversationForm
         Return image
     End Function
 
+    ''' <summary>
+    ''' Applies the toolbar's font name, size and Bold, Italic and Underline states to the message box.
+    ''' </summary>
+    Protected Sub UpdateTextFonts()
+        Dim style As FontStyle = FontStyle.Regular
+        If Me.bMessageBold.Checked Then style = style Or FontStyle.Bold
+        If Me.bMessageItalic.Checked Then style = style Or FontStyle.Italic
+        If Me.bMessageUnderline.Checked Then style = style Or FontStyle.Underline
+
+        Me.rtbMessage.Font = New Font(Me.cbMessageFontName.Text, CSng(Me.cbMessageFontSize.Text), style)
+    End Sub
+
     Protected Sub PerformNudge()
         Using soundPlayer As New Media.SoundPlayer(My.Resources.nudgeSound)
             soundPlayer.Play()
