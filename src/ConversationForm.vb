@@ -58,6 +58,14 @@ Public Class ConversationForm
 
 #End Region
 
+    ''' <summary>
+    ''' Mono's ContainerControl.Validate is an empty stub, so the controls are validated here, as
+    ''' Windows validates the active control.
+    ''' </summary>
+    Public Shadows Function Validate() As Boolean
+        Return Me.ValidateChildren()
+    End Function
+
     Private Sub ConversationForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Clears the designer placeholder texts. tmrKeyboardLocks refills the lock labels.
         Me.lMessageStatus.Text = String.Empty

@@ -21,6 +21,14 @@ Public Class MainForm
 
     Private WithEvents _contactList As UserContactList
 
+    ''' <summary>
+    ''' Mono's ContainerControl.Validate is an empty stub, so the controls are validated here, as
+    ''' Windows validates the active control.
+    ''' </summary>
+    Public Shadows Function Validate() As Boolean
+        Return Me.ValidateChildren()
+    End Function
+
 #Region " Form Event Handlers "
     Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.UpdateUserDetails()

@@ -12,6 +12,7 @@ Namespace Gui
         Private WithEvents _contactList As UserContactList
         Private ReadOnly _nonMessengerGroup As New Group("Non-Messenger Contacts")
         Private ReadOnly _collapsedGroups As New List(Of Group)
+        Private _isRefreshing As Boolean
 
         Public Property Client() As MsnClient
             Get
@@ -84,7 +85,7 @@ Namespace Gui
         End Sub
 
         Protected Overrides Sub OnAfterCollapse(ByVal e As TreeViewEventArgs)
-            If Not _collapsedGroups.Contains(e.Node.Tag) Then _collapsedGroups.Add(e.Node.Tag)
+            If Not _isRefreshing AndAlso Not _collapsedGroups.Contains(e.Node.Tag) Then _collapsedGroups.Add(e.Node.Tag)
             MyBase.OnAfterCollapse(e)
             Me.Invalidate()
         End Sub
@@ -118,6 +119,7 @@ Namespace Gui
                 If Me.SelectedNode.Parent IsNot Nothing Then selectedParentTag = Me.SelectedNode.Parent.Tag
             End If
 
+            _isRefreshing = True
             Me.BeginUpdate()
             Me.Nodes.Clear()
             If _contactList IsNot Nothing Then
@@ -132,11 +134,13 @@ Namespace Gui
             End If
 
             For Each node As TreeNode In Me.AllNodes()
+                If TypeOf node.Tag Is Group AndAlso Not _collapsedGroups.Contains(node.Tag) Then node.Expand()
                 If node.Tag Is selectedTag AndAlso (node.Parent Is Nothing OrElse node.Parent.Tag Is selectedParentTag) Then
                     Me.SelectedNode = node
                 End If
             Next
             Me.EndUpdate()
+            _isRefreshing = False
         End Sub
 
         Private Sub AddGroupNode(ByVal group As Group, ByVal contacts As IEnumerable(Of Contact))
@@ -145,7 +149,6 @@ Namespace Gui
                 groupNode.Nodes.Add(New TreeNode(contact.GetViewableName()) With {.Tag = contact})
             Next
             Me.Nodes.Add(groupNode)
-            If Not _collapsedGroups.Contains(group) Then groupNode.Expand()
         End Sub
 
         Private Iterator Function AllNodes() As IEnumerable(Of TreeNode)

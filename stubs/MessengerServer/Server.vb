@@ -23,7 +23,7 @@ Public Module Server
 
     Public Sub Main(ByVal args As String())
         Dim port As Integer = Integer.Parse(If(args.Length > 0, args(0), Protocol.ServerEndPoint()(1)))
-        Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Accounts.xml"))
+        Load(Path.Combine(Path.GetDirectoryName(GetType(Account).Assembly.Location), "Accounts.xml"))
         Dim listener As New TcpListener(IPAddress.Loopback, port)
         listener.Start()
         Console.WriteLine("Messenger server listening on 127.0.0.1:{0} with {1} accounts.", port, Accounts.Count)
