@@ -119,7 +119,9 @@ Public Class SignInForm
     '''     Control Events   '''
     Private Sub cbPassportName_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbPassportName.SelectedIndexChanged
         ' The combo items are built from _signInDetails in the same order, so a combo index is
-        ' also the index of the matching saved entry.
+        ' also the index of the matching saved entry. Mono raises this event with no item selected
+        ' when Forget me removes the selected item.
+        If cbPassportName.SelectedIndex = -1 Then Return
         Dim selectedDetails As SignInDetails = _signInDetails(cbPassportName.SelectedIndex)
 
         tbPassword.Text = UnprotectPassword(selectedDetails.Password)

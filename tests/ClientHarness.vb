@@ -2,6 +2,7 @@ Imports System.Net
 Imports System.Net.Sockets
 Imports System.Reflection
 Imports System.Threading
+Imports System.Diagnostics
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -65,7 +66,10 @@ Public NotInheritable Class ClientHarness
     Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal what As String = "condition")
         Dim deadline As Date = Date.Now.AddSeconds(15)
         Do Until condition()
-            If Date.Now > deadline Then Throw New TimeoutException("Timed out waiting for " & what)
+            If Date.Now > deadline Then
+                Dim open As String = String.Join(", ", Ui(Function() Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & " " & f.Text).ToArray()))
+                Throw New TimeoutException("Timed out waiting for " & what & "; open windows: " & open)
+            End If
             Thread.Sleep(20)
         Loop
     End Sub
@@ -82,21 +86,38 @@ Public NotInheritable Class ClientHarness
 
     ''' <summary>Answers the message box that is open with the button of that text; returns its message.</summary>
     Public Shared Function AnswerMessageBox(Optional ByVal button As String = "OK") As String
-        Dim box As Form = WaitForForm(Of Form)(Function(f) f.GetType().Name = "MessageBoxForm")
-        Return Ui(Function()
-                      Dim message As String = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
-                      box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = button).PerformClick()
-                      Return message
-                  End Function)
+        Dim box As Form = Nothing
+        WaitFor(Function()
+                    box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+                    Return box IsNot Nothing
+                End Function, "a message box")
+        Dim message As String = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
+        box.BeginInvoke(New Action(Sub() box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = button).PerformClick()))
+        Return message
     End Function
 
+    ''' <summary>
+    ''' A saved name is picked from the list; another is typed, which under Mono leaves no item
+    ''' selected without raising SelectedIndexChanged.
+    ''' </summary>
+    Public Shared Sub TypePassportName(ByVal passport As String)
+        Dim box As ComboBox = SignInForm.cbPassportName
+        Dim index As Integer = box.Items.IndexOf(passport)
+        If index = -1 Then
+            GetType(ComboBox).GetField("selected_index", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(box, -1)
+            box.Text = passport
+        Else
+            box.SelectedIndex = index
+        End If
+    End Sub
+
     Public Shared Sub SignIn(ByVal passport As String, ByVal password As String)
-        Ui(Sub()
-               SignInForm.cbPassportName.Text = passport
-               SignInForm.tbPassword.Text = password
-               SignInForm.bSignIn.PerformClick()
-           End Sub)
-        WaitFor(Function() Ui(Function() MainForm.Visible AndAlso Program.MessengerClient.IsSignedIn), "the main window")
+        UiLater(Sub()
+                    TypePassportName(passport)
+                    SignInForm.tbPassword.Text = password
+                    SignInForm.bSignIn.PerformClick()
+                End Sub)
+        WaitFor(Function() Ui(Function() MainForm.Visible AndAlso MainForm.tbUserDisplayName.Text = Program.MessengerClient.DisplayName), "the main window")
     End Sub
 
     Public Shared Sub SignOut()
@@ -112,6 +133,17 @@ Public NotInheritable Class ClientHarness
         AddHandler client.SignInCompleted, Sub() completed = True
         client.SignIn(passport, password, OnlineStatus.Online)
         WaitFor(Function() completed, "the peer's sign-in")
+        Return client
+    End Function
+
+    ''' <summary>Starts another client process the way the README does, with these arguments.</summary>
+    Public Shared Function StartClient(ByVal arguments As String) As Process
+        Dim start As New ProcessStartInfo("mono", "MessengerDotNetClient.exe " & arguments) With {
+            .WorkingDirectory = IO.Path.GetDirectoryName(GetType(Program).Assembly.Location), .UseShellExecute = False,
+            .RedirectStandardOutput = True, .RedirectStandardError = True}
+        Dim client As Process = Process.Start(start)
+        client.BeginOutputReadLine()
+        client.BeginErrorReadLine()
         Return client
     End Function
 

@@ -20,12 +20,7 @@ Public Class StartTests
     <Fact>
     Public Sub CommandLine_SignsIn_AndConsoleControlEventsAreHandled()
         Dim watcher As MsnClient = ClientHarness.Peer("dave@example.com", "dave")
-        Dim start As New ProcessStartInfo("mono", "MessengerDotNetClient.exe usr:carol@example.com pwd:carol asi") With {
-            .WorkingDirectory = Path.GetDirectoryName(GetType(Program).Assembly.Location), .UseShellExecute = False,
-            .RedirectStandardOutput = True, .RedirectStandardError = True}
-        Using client As Process = Process.Start(start)
-            client.BeginOutputReadLine()
-            client.BeginErrorReadLine()
+        Using client As Process = ClientHarness.StartClient("usr:carol@example.com pwd:carol asi")
             ClientHarness.WaitFor(Function() ClientHarness.FindContact(watcher, "carol@example.com").Status = OnlineStatus.Online, "carol online")
 
             Process.Start("kill", "-INT " & client.Id).WaitForExit()
