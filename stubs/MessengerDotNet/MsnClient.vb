@@ -176,7 +176,6 @@ Public Class MsnClient
             conversation.Ended()
         Next
         If _disposed Then Return
-        Try
         ContactList.Clear()
         If wasSignedIn Then
             RaiseEvent SignedOut(Me, New SignedOutEventArgs(_cause))
@@ -184,9 +183,6 @@ Public Class MsnClient
             RaiseEvent SignInCancelled(Me, EventArgs.Empty)
         End If
         RaiseEvent Disconnected(Me, New DisconnectedEventArgs())
-        Catch ex As Exception
-            Trace.WriteLine("DEBUG " & ex.ToString())
-        End Try
     End Sub
 
     Private Function FindConversation(ByVal id As String) As ConversationClient
