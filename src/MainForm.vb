@@ -22,10 +22,11 @@ Public Class MainForm
     Private WithEvents _contactList As UserContactList
 
     ''' <summary>
-    ''' Mono's ContainerControl.Validate is an empty stub, so the controls are validated here, as
-    ''' Windows validates the active control.
+    ''' Mono's ContainerControl.Validate is an empty stub, so the controls are validated here while
+    ''' one of them is active, as Windows validates the active control.
     ''' </summary>
     Public Shadows Function Validate() As Boolean
+        If Me.ActiveControl Is Nothing Then Return True
         Return Me.ValidateChildren()
     End Function
 
