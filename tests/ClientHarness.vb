@@ -111,10 +111,11 @@ Public NotInheritable Class ClientHarness
         End If
     End Sub
 
-    Public Shared Sub SignIn(ByVal passport As String, ByVal password As String)
+    Public Shared Sub SignIn(ByVal passport As String, ByVal password As String, Optional ByVal savePassword As Boolean = True)
         UiLater(Sub()
                     TypePassportName(passport)
                     SignInForm.tbPassword.Text = password
+                    SignInForm.ckbSavePassword.Checked = savePassword
                     SignInForm.bSignIn.PerformClick()
                 End Sub)
         WaitFor(Function() Ui(Function() MainForm.Visible AndAlso MainForm.tbUserDisplayName.Text = Program.MessengerClient.DisplayName), "the main window")

@@ -78,10 +78,8 @@ Public Class SignInTests
 
     <Fact>
     Public Sub SavedNames_FillTheirPassword_AndForgetMeRemovesThem()
-        ClientHarness.Ui(Sub() _form.ckbSavePassword.Checked = False)
-        ClientHarness.SignIn("bob@example.com", "bob")
+        ClientHarness.SignIn("bob@example.com", "bob", savePassword:=False)
         ClientHarness.SignOut()
-        ClientHarness.Ui(Sub() _form.ckbSavePassword.Checked = True)
         ClientHarness.SignIn("alice@example.com", "alice")
         ClientHarness.SignOut()
 

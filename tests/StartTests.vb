@@ -19,7 +19,7 @@ Public Class StartTests
     ''' </summary>
     <Fact>
     Public Sub CommandLine_SignsIn_AndConsoleControlEventsAreHandled()
-        Dim watcher As MsnClient = ClientHarness.Peer("dave@example.com", "dave")
+        Dim watcher As MsnClient = ClientHarness.Peer("alice@example.com", "alice")
         Using client As Process = ClientHarness.StartClient("usr:carol@example.com pwd:carol asi")
             ClientHarness.WaitFor(Function() ClientHarness.FindContact(watcher, "carol@example.com").Status = OnlineStatus.Online, "carol online")
 
