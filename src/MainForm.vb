@@ -520,8 +520,9 @@ Public Class MainForm
             Me.tbUserDisplayName.Text = Me._msgrClient.DisplayName
             Dim userdata As UserInitialData = Me._msgrClient.InitialData
             Dim inboxCount As Integer = userdata.MailData.InboxUnreadMessages
-            ' This relies on the designer text containing the {0} placeholder.
-            Me.miMainFileGoToEmailInbox.Text = String.Format(Me.miMainFileGoToEmailInbox.Text, inboxCount)
+            ' The designer text holds the {0} placeholder; it is kept in Tag so each sign-in shows its own count.
+            If Me.miMainFileGoToEmailInbox.Tag Is Nothing Then Me.miMainFileGoToEmailInbox.Tag = Me.miMainFileGoToEmailInbox.Text
+            Me.miMainFileGoToEmailInbox.Text = String.Format(CStr(Me.miMainFileGoToEmailInbox.Tag), inboxCount)
             Dim emailNotif As New NotificationPopup(NotificationPopup.PopupNotificationType.InitialEmailCount, String.Format("You have {0} unread emails in your inbox.", inboxCount))
             emailNotif.Show()
 

@@ -19,6 +19,16 @@ Public Class AddressBookTests
         ClientHarness.Ui(Sub() _view.SelectedNode = FindNode(text))
     End Sub
 
+    ''' <summary>Contacts > Create Group, answered in its dialog.</summary>
+    Private Sub CreateGroup(ByVal name As String)
+        ClientHarness.UiLater(Sub() _main.miMainContactsCreateGroup.PerformClick())
+        Dim dialog As AddGroupDialog = ClientHarness.WaitForForm(Of AddGroupDialog)()
+        ClientHarness.Ui(Sub()
+                             dialog.tbName.Text = name
+                             dialog.bOk.PerformClick()
+                         End Sub)
+    End Sub
+
     <Fact>
     Public Sub ContactList_ShowsGroups_ContactsInNoGroup_AndNonMessengerContacts()
         ClientHarness.SignIn("alice@example.com", "alice")
@@ -40,15 +50,9 @@ Public Class AddressBookTests
     <Fact>
     Public Sub Groups_CreateRefusesADuplicate_RenameAndDeleteAskByName()
         ClientHarness.SignIn("bob@example.com", "bob")
-        For Each name As String In {"Family", "family"}
-            ClientHarness.UiLater(Sub() _main.miMainContactsCreateGroup.PerformClick())
-            Dim dialog As AddGroupDialog = ClientHarness.WaitForForm(Of AddGroupDialog)()
-            ClientHarness.Ui(Sub()
-                                 dialog.tbName.Text = name
-                                 dialog.bOk.PerformClick()
-                             End Sub)
-            ClientHarness.WaitFor(Function() FindNode("Family") IsNot Nothing, "the new group")
-        Next
+        CreateGroup("Family")
+        ClientHarness.WaitFor(Function() FindNode("Family") IsNot Nothing, "the new group")
+        CreateGroup("family")
         Assert.StartsWith("A group with the name ""family"" already exists", ClientHarness.AnswerMessageBox())
 
         SelectNode("Family")
@@ -65,12 +69,7 @@ Public Class AddressBookTests
     <Fact>
     Public Sub Contacts_AddToAGroup_RemoveFromIt_BlockAndDeleteFromTheAddressBook()
         ClientHarness.SignIn("dave@example.com", "dave")
-        ClientHarness.UiLater(Sub() _main.miMainContactsCreateGroup.PerformClick())
-        Dim groupDialog As AddGroupDialog = ClientHarness.WaitForForm(Of AddGroupDialog)()
-        ClientHarness.Ui(Sub()
-                             groupDialog.tbName.Text = "Club"
-                             groupDialog.bOk.PerformClick()
-                         End Sub)
+        CreateGroup("Club")
         For Each passport As String In {"carol@example.com", "zed@example.com"}
             SelectNode("Club")
             ClientHarness.UiLater(Sub() _main.miMainContactsAddContact.PerformClick())

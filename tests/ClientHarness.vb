@@ -53,7 +53,10 @@ Public NotInheritable Class ClientHarness
         SignInForm.Invoke(work)
     End Sub
 
-    ''' <summary>Starts work on the UI thread without waiting, for what opens a modal window.</summary>
+    ''' <summary>
+    ''' Starts work on the UI thread without waiting, for what opens a modal window or pumps
+    ''' messages itself (under Mono, a DoEvents inside an Invoke loses later Invokes).
+    ''' </summary>
     Public Shared Sub UiLater(ByVal work As Action)
         SignInForm.BeginInvoke(work)
     End Sub
@@ -88,7 +91,7 @@ Public NotInheritable Class ClientHarness
     Public Shared Function AnswerMessageBox(Optional ByVal button As String = "OK") As String
         Dim box As Form = Nothing
         WaitFor(Function()
-                    box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+                    box = Ui(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm"))
                     Return box IsNot Nothing
                 End Function, "a message box")
         Dim message As String = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
@@ -112,6 +115,7 @@ Public NotInheritable Class ClientHarness
     End Sub
 
     Public Shared Sub SignIn(ByVal passport As String, ByVal password As String, Optional ByVal savePassword As Boolean = True)
+        WaitFor(Function() Ui(Function() SignInForm.bSignIn.Enabled), "the sign-in window")
         UiLater(Sub()
                     TypePassportName(passport)
                     SignInForm.tbPassword.Text = password

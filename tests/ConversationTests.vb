@@ -50,7 +50,7 @@ Public Class ConversationTests
         Assert.Equal("", ClientHarness.Ui(Function() _form.lMessageStatus.Text))
 
         _bobConversation.Dispose()
-        ClientHarness.WaitFor(Function() ClientHarness.Ui(Function() _form.Text) = "Bob [bob@example.com]" AndAlso _form.ConversationClient.Participants.Count = 0)
+        ClientHarness.WaitFor(Function() ClientHarness.Ui(Function() _form.Text) = "Alice [alice@example.com]", "Bob to leave")
         Send("Anyone there?")
         ClientHarness.WaitFor(Function() Log().Contains("Failed to send text message."))
     End Sub

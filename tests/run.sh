@@ -7,12 +7,24 @@ dotnet build tests/MessengerDotNetClient.Tests.vbproj -nologo -v q || exit 1
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 runner="$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 export TERM=dumb HOME=$(mktemp -d)
-run=(mono "$runner" tests/bin/Debug/net48/MessengerDotNetClient.Tests.dll -noshadow -noappdomain "$@")
+log="$HOME/xunit.log"
+touch "$log"
+run=(mono "$runner" tests/bin/Debug/net48/MessengerDotNetClient.Tests.dll -noshadow -noappdomain -verbose "$@")
 if [ -z "${DISPLAY:-}" ]; then run=(xvfb-run -a -s "-screen 0 1280x1024x24" "${run[@]}"); fi
-"${run[@]}" 2>&1 | tee "$HOME/xunit.log" | grep -v '^SendMessage (\|^ALSA lib'
-status=${PIPESTATUS[0]}
-summary=$(grep -oE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+' "$HOME/xunit.log" | tail -1)
+# The runner can stay alive after its summary (WinForms threads under Mono), so it is ended then.
+setsid "${run[@]}" > "$log" 2>&1 &
+pid=$!
+tail -n +1 -f "$log" --pid=$pid | grep --line-buffered -v '^SendMessage (\|^ALSA lib' &
+for _ in $(seq 1 1200); do
+    kill -0 $pid 2>/dev/null || break
+    if grep -qE 'Total: [0-9]+, Errors' "$log"; then sleep 3; kill -9 -- -$pid 2>/dev/null; break; fi
+    sleep 1
+done
+kill -9 -- -$pid 2>/dev/null
+sleep 1
+summary=$(grep -oE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+' "$log" | tail -1)
+[ -n "$summary" ] || { echo "0 passed, 1 failed"; exit 1; }
 total=$(echo "$summary" | sed -E 's/Total: ([0-9]+).*/\1/')
-failed=$(echo "$summary" | sed -E 's/.*Errors: ([0-9]+), Failed: ([0-9]+)/\1+\2/' | bc)
-echo "$(( ${total:-0} - ${failed:-0} )) passed, ${failed:-0} failed"
-exit $status
+failed=$(( $(echo "$summary" | sed -E 's/.*Errors: ([0-9]+), Failed: ([0-9]+)/\1 + \2/') ))
+echo "$(( total - failed )) passed, $failed failed"
+[ "$failed" -eq 0 ]
