@@ -149,16 +149,15 @@ Public Class Session
                 End If
             Case "MSG" ' conversation, kind, text and the text's font
                 Dim participants As List(Of Session) = Nothing
+                Dim others As Session() = {}
                 If Server.Conversations.TryGetValue(f(1), participants) AndAlso participants.Contains(Me) Then
-                    Dim others As Session() = participants.Where(Function(p) p IsNot Me).ToArray()
-                    If others.Length = 0 AndAlso f(2) = "T" Then Send("NAK", f(1))
-                    Dim forwarded As String() = New String() {"MSG", f(1), _account.Passport}.Concat(f.Skip(2)).ToArray()
-                    For Each other As Session In others
-                        other.Send(forwarded)
-                    Next
-                ElseIf f(2) = "T" Then
-                    Send("NAK", f(1))
+                    others = participants.Where(Function(p) p IsNot Me).ToArray()
                 End If
+                If others.Length = 0 AndAlso f(2) = "T" Then Send("NAK", f(1))
+                Dim forwarded As String() = New String() {"MSG", f(1), _account.Passport}.Concat(f.Skip(2)).ToArray()
+                For Each other As Session In others
+                    other.Send(forwarded)
+                Next
             Case "BYE"
                 Leave(f(1))
         End Select
