@@ -143,6 +143,8 @@ Public Class MsnClient
         Try
             Dim endPoint As String() = Protocol.ServerEndPoint()
             tcp.Connect(endPoint(0), Integer.Parse(endPoint(1)))
+            ' A sign-in cancelled while connecting closes the stream; the reader then refuses it
+            ' with an ArgumentException, which ends the connection like the others.
             Dim stream As NetworkStream = tcp.GetStream()
             SyncLock _sendLock
                 _writer = New StreamWriter(stream, New UTF8Encoding(False)) With {.AutoFlush = True, .NewLine = vbLf}
@@ -156,7 +158,7 @@ Public Class MsnClient
                 Trace.WriteLine("<< " & line)
                 Handle(Protocol.SplitFields(line))
             Loop
-        Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is SocketException OrElse TypeOf ex Is ObjectDisposedException OrElse TypeOf ex Is InvalidOperationException
+        Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is SocketException OrElse TypeOf ex Is ObjectDisposedException OrElse TypeOf ex Is InvalidOperationException OrElse TypeOf ex Is ArgumentException
             Trace.WriteLine("Connection ended: " & ex.Message)
         End Try
         tcp.Close()
