@@ -26,7 +26,7 @@ Public Class PresenceTests
 
         ClientHarness.RaiseHandler(_main, "cmsStatus_DropDownItemClicked", _main.cmsStatus, New ToolStripItemClickedEventArgs(_main.miStatusHidden))
         ClientHarness.WaitFor(Function() AliceAsBobSeesHer().Status = OnlineStatus.Offline, "Offline at Bob's")
-        Assert.Equal(OnlineStatus.Hidden, Program.MessengerClient.Status)
+        ClientHarness.WaitFor(Function() Program.MessengerClient.Status = OnlineStatus.Hidden, "Hidden confirmed to Alice")
     End Sub
 
     <Fact>
@@ -38,6 +38,7 @@ Public Class PresenceTests
                          End Sub)
         ClientHarness.RaiseHandler(_main, "tbDisplayName_KeyDown", box, New KeyEventArgs(Keys.Enter))
         ClientHarness.WaitFor(Function() AliceAsBobSeesHer().DisplayName = "Alice in Wonderland", "the new name at Bob's")
+        ClientHarness.WaitFor(Function() Program.MessengerClient.DisplayName = "Alice in Wonderland", "the new name confirmed to Alice")
 
         ClientHarness.Ui(Sub() box.Text = "")
         ClientHarness.RaiseHandler(_main, "tbDisplayName_KeyDown", box, New KeyEventArgs(Keys.Enter))
