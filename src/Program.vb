@@ -143,6 +143,11 @@ Public NotInheritable Class Program
 
         ' Upgrade user settings so that preferences will survive/migrate to a new application version/build.
         My.Settings.Upgrade()
+        ' Mono's settings provider saves a setting that still holds its default as an empty value,
+        ' so each one is set to its own value once.
+        For Each setting As Configuration.SettingsProperty In My.Settings.Properties
+            My.Settings(setting.Name) = My.Settings(setting.Name)
+        Next
 
         ' Set on the shared members before the client is created.
         MsnClient.ClientName = GetType(Program).Namespace

@@ -36,4 +36,39 @@ Public Class HelpAndToolsTests
         ClientHarness.Ui(Sub() options.bCancel.PerformClick())
         ClientHarness.WaitFor(Function() ClientHarness.Ui(Function() Not Application.OpenForms.OfType(Of OptionsDialog)().Any()))
     End Sub
+
+    ''' <summary>The menus' links go through WebHelper.LaunchWebPage to an xdg-open on PATH that records them.</summary>
+    <Fact>
+    Public Sub Links_AreHandedToTheDesktopsOpener_AfterASignIn()
+        Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
+        Dim opened As String = IO.Path.Combine(folder, "opened")
+        IO.File.WriteAllText(IO.Path.Combine(folder, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> " & opened & vbLf)
+        Process.Start("chmod", "+x " & IO.Path.Combine(folder, "xdg-open")).WaitForExit()
+        Dim path As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", folder & ":" & path)
+        Try
+            ClientHarness.SignIn("alice@example.com", "alice")
+            Dim main As MainForm = ClientHarness.MainForm
+            ClientHarness.UiLater(Sub()
+                                 main.miMainFileGoToMsnHome.PerformClick()
+                                 main.miMainFileGoToEmailInbox.PerformClick()
+                                 main.miMainHelpSupportForums.PerformClick()
+                                 main.miMainHelpSubmitBug.PerformClick()
+                             End Sub)
+            ClientHarness.WaitFor(Function() IO.File.Exists(opened) AndAlso IO.File.ReadAllLines(opened).Length = 4, "four links opened")
+            Assert.Equal({"http://forums.example/support", "http://localhost/mail/folders.aspx", "http://localhost/mail/inbox.aspx", "http://tracker.example/submit-bug"}, IO.File.ReadAllLines(opened).OrderBy(Function(url) url))
+        Finally
+            Environment.SetEnvironmentVariable("PATH", path)
+            ClientHarness.SignOut()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UrlSettings_KeepTheirDefaults_AcrossASave()
+        Dim settings As MessengerDotNet.Client.My.MySettings = MessengerDotNet.Client.My.MySettings.Default
+        settings.Save()
+        settings.Reload()
+        Assert.Equal("http://forums.example/support", settings.UrlSupportForums)
+        Assert.Equal("http://tracker.example/submit-bug", settings.UrlSubmitBug)
+    End Sub
 End Class
