@@ -130,9 +130,17 @@ Public NotInheritable Class Program
     Friend Shared Sub Main()
         ConsoleManager.Create()
         Console.Title = String.Format("Trace - {0}", Application.ProductName)
+        ' Mono's terminal console sets a title only for xterm-like terminal types; tmux and screen
+        ' take the same sequence.
+        If Environment.GetEnvironmentVariable("TERM") Like "tmux*" OrElse Environment.GetEnvironmentVariable("TERM") Like "screen*" Then Console.Write(ChrW(27) & "]0;{0}" & ChrW(7), Console.Title)
         Console.SetWindowSize(60, 40)
         ' Width matches the window; Short.MaxValue - 1 gives 32766 lines of trace history.
-        Console.SetBufferSize(Console.WindowWidth, Short.MaxValue - 1)
+        ' Mono's terminal console driver throws NotImplementedException here; the terminal keeps
+        ' its own buffer then.
+        Try
+            Console.SetBufferSize(Console.WindowWidth, Short.MaxValue - 1)
+        Catch ex As NotImplementedException
+        End Try
 
         Dim handlerFn As New WinApi.ConsoleCtrlHandlerDelegate(AddressOf Console_ConsoleCtrlHandler)
         WinApi.ConsoleAddCtrlHandler(handlerFn)

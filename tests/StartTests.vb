@@ -13,22 +13,44 @@ Public Class StartTests
         Assert.Equal("Online", ClientHarness.Ui(Function() form.cmsStatus.Items(0).Text))
     End Sub
 
+    Private Declare Function posix_openpt Lib "libc" (ByVal flags As Integer) As Integer
+    Private Declare Function grantpt Lib "libc" (ByVal fd As Integer) As Integer
+    Private Declare Function unlockpt Lib "libc" (ByVal fd As Integer) As Integer
+    Private Declare Function ptsname Lib "libc" (ByVal fd As Integer) As IntPtr
+    Private Declare Function read Lib "libc" (ByVal fd As Integer, ByVal buffer As Byte(), ByVal count As IntPtr) As IntPtr
+    Private Declare Function close Lib "libc" (ByVal fd As Integer) As Integer
+
     ''' <summary>
-    ''' The README's start command in a process of its own: usr/pwd/asi sign it in; Ctrl+C is
-    ''' ignored and SIGTERM ends Main cleanly.
+    ''' The README's start command in a process of its own, on a terminal (a pseudo-terminal whose
+    ''' other side this test holds): usr/pwd/asi sign it in and it titles the terminal; Ctrl+C is
+    ''' ignored; SIGTERM, and closing the terminal while signed in, end Main cleanly.
     ''' </summary>
     <Fact>
     Public Sub CommandLine_SignsIn_AndConsoleControlEventsAreHandled()
         Dim watcher As MsnClient = ClientHarness.Peer("alice@example.com", "alice")
-        Using client As Process = ClientHarness.StartClient("usr:carol@example.com pwd:carol asi")
-            ClientHarness.WaitFor(Function() ClientHarness.FindContact(watcher, "carol@example.com").Status = OnlineStatus.Online, "carol online")
+        For Each closeTerminal As Boolean In {False, True}
+            Dim terminal As Integer = posix_openpt(&H80102) ' O_RDWR, O_NOCTTY, O_CLOEXEC
+            grantpt(terminal)
+            unlockpt(terminal)
+            Dim start As New ProcessStartInfo("setsid", String.Format("-w sh -c 'exec mono MessengerDotNetClient.exe usr:carol@example.com pwd:carol asi <{0} >{0} 2>&1'", Runtime.InteropServices.Marshal.PtrToStringAnsi(ptsname(terminal)))) With {
+                .WorkingDirectory = Path.GetDirectoryName(GetType(Program).Assembly.Location), .UseShellExecute = False}
+            ' Mono's console swallows write errors on a terminal type it knows, and not on a dumb one.
+            start.EnvironmentVariables("TERM") = If(closeTerminal, "dumb", "xterm")
+            Using client As Process = Process.Start(start)
+                ClientHarness.WaitFor(Function() ClientHarness.FindContact(watcher, "carol@example.com").Status = OnlineStatus.Online, "carol online")
+                Dim output(65535) As Byte
+                Dim count As Integer = read(terminal, output, New IntPtr(output.Length)).ToInt32()
+                Assert.Contains(If(closeTerminal, ">> USR carol", ChrW(27) & "]0;Trace - Messenger.NET" & ChrW(7)), Text.Encoding.UTF8.GetString(output, 0, count))
 
-            Process.Start("kill", "-INT " & client.Id).WaitForExit()
-            Assert.False(client.WaitForExit(1500))
-            Process.Start("kill", "-TERM " & client.Id).WaitForExit()
-            Assert.True(client.WaitForExit(15000))
-            Assert.Equal(0, client.ExitCode)
-        End Using
+                Process.Start("kill", "-INT " & client.Id).WaitForExit()
+                Assert.False(client.WaitForExit(1500))
+                If closeTerminal Then close(terminal) Else Process.Start("kill", "-TERM " & client.Id).WaitForExit()
+                Assert.True(client.WaitForExit(15000))
+                Assert.Equal(0, client.ExitCode)
+            End Using
+            If Not closeTerminal Then close(terminal)
+            ClientHarness.WaitFor(Function() ClientHarness.FindContact(watcher, "carol@example.com").Status = OnlineStatus.Offline, "carol signed out")
+        Next
         watcher.Dispose()
     End Sub
 End Class

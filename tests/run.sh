@@ -6,7 +6,7 @@ cd "$(dirname "$0")/.."
 dotnet build tests/MessengerDotNetClient.Tests.vbproj -nologo -v q || exit 1
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 runner="$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
-export TERM=dumb HOME=$(mktemp -d)
+export HOME=$(mktemp -d)
 log="$HOME/xunit.log"
 touch "$log"
 run=(mono "$runner" tests/bin/Debug/net48/MessengerDotNetClient.Tests.dll -noshadow -noappdomain -verbose "$@")

@@ -6,7 +6,9 @@
  * The terminal the program was started from is its console, so the console calls succeed and
  * there is no console window. Console control handlers are called, as on Windows, from a thread
  * of their own: CTRL_C (0) on SIGINT, CTRL_CLOSE (2) on SIGHUP, CTRL_SHUTDOWN (6) on SIGTERM.
+ * After SIGHUP, writes to the console go nowhere.
  */
+#include <fcntl.h>
 #include <pthread.h>
 #include <signal.h>
 #include <stddef.h>
@@ -25,11 +27,20 @@ int FreeConsole(void) { return 1; }
 void *GetConsoleWindow(void) { return NULL; }
 int FlashWindowEx(void *flash_info) { (void)flash_info; return 0; }
 
-/* Only the pipe write happens inside the signal handler. */
+/* Only async-signal-safe calls happen inside the signal handler. After SIGHUP the terminal is
+ * gone, but a Windows close handler can still write to its console: the output goes nowhere. */
 static void on_signal(int sig)
 {
     unsigned char c = (unsigned char)sig;
-    ssize_t written = write(signal_pipe[1], &c, 1);
+    ssize_t written;
+
+    if (sig == SIGHUP) {
+        int null_fd = open("/dev/null", O_WRONLY);
+        dup2(null_fd, STDOUT_FILENO);
+        dup2(null_fd, STDERR_FILENO);
+        close(null_fd);
+    }
+    written = write(signal_pipe[1], &c, 1);
     (void)written;
 }
 
