@@ -153,8 +153,8 @@ Public Class ConversationForm
         Me.tsMessage.Visible = Me.miMainViewToolbar.Checked
         Dim ibottom As Integer = Me.rtbMessage.Bottom
         ' The message box keeps its bottom edge and grows into the toolbar's space when the
-        ' toolbar is hidden, e.g. 100 + 25 = 125 pixels with the designer toolbar height.
-        Me.rtbMessage.Height = 100 + IIf(Me.tsMessage.Visible, 0, Me.tsMessage.Height)
+        ' toolbar is hidden.
+        Me.rtbMessage.Height = ibottom - IIf(Me.tsMessage.Visible, Me.tsMessage.Bottom, Me.tsMessage.Top)
         Me.rtbMessage.Top = ibottom - Me.rtbMessage.Height
     End Sub
 
@@ -208,6 +208,8 @@ Public Class ConversationForm
         ' panel 249 x 46) this gives (171.5, 147.5), which is rounded to (172, 148).
         Dim nudgeInitLocation As New Drawing.Point(Me.rtbLog.Left + (Me.rtbLog.Width / 2) - (Me.plNudge.Width / 2), Me.rtbLog.Top + (Me.rtbLog.Height / 2) - (Me.plNudge.Height / 2))
         Me.plNudge.Location = nudgeInitLocation
+        ' The designer adds the panel last, under the log, so it is brought to the front.
+        Me.plNudge.BringToFront()
         Me.plNudge.Visible = True
 
         ' Shakes the panel for 500 ms, pumping messages so each move is painted. Together with the
@@ -588,7 +590,8 @@ Public Class ConversationForm
                 If Not e.Shift Then
                     If Not Me._msgrClient.IsSignedIn Then Exit Select
                     e.SuppressKeyPress = True
-                    Me.bMessageSend.PerformClick()
+                    ' Mono's PerformClick clicks a disabled item too, so an empty box is not sent.
+                    If Me.bMessageSend.Enabled Then Me.bMessageSend.PerformClick()
                 End If
                 Exit Select
         End Select
@@ -644,6 +647,10 @@ Public Class ConversationForm
     End Sub
 
     Private Sub EmoticonsPopup_EmoticonSelected(ByVal sender As Object, ByVal e As EmoticonSelectedEventArgs)
+        ' Every window that was loaded is subscribed; only the one that opened the popup owns it.
+        If EmoticonsPopup.Owner IsNot Me Then Exit Sub
+        ' Without a window manager, Mono raises no LostFocus when the popup hides itself.
+        Me.bMessageInsertEmoticon.Checked = False
         Me.rtbMessage.SelectedText = e.EmoticonInfo.QuickText
     End Sub
 
@@ -651,6 +658,9 @@ Public Class ConversationForm
     End Sub
 
     Private Sub EmoticonsPopup_LostFocus(ByVal sender As Object, ByVal e As EventArgs)
+        ' Under a window manager, Mono raises LostFocus on the popup as it is shown, while it is
+        ' still the active window or holds the focus.
+        If EmoticonsPopup.Owner IsNot Me OrElse Form.ActiveForm Is EmoticonsPopup OrElse EmoticonsPopup.ContainsFocus Then Exit Sub
         Me.bMessageInsertEmoticon.Checked = False
     End Sub
 

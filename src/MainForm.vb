@@ -277,7 +277,8 @@ Public Class MainForm
         ' contact is not a group and contact is not in non-messenger user group
         Me.miContactSendIm.Visible = Not Me.cvContacts.SelectedContactGroup Is Me.cvContacts.NonMessengerGroup
         ' The separator follows Send IM so the menu never starts with a separator.
-        Me.tssContact1.Visible = Me.miContactSendIm.Visible
+        ' Available is the state just set; Visible reads False while the menu is still closed.
+        Me.tssContact1.Visible = Me.miContactSendIm.Available
         Me.miContactBlock.Checked = Me._contactList.BlockList.Contains(Me.cvContacts.SelectedContact)
         Me.miContactBlock.Text = CStr(IIf(Me.miContactBlock.Checked, "&Unblock", "&Block"))
     End Sub

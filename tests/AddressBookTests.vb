@@ -88,6 +88,7 @@ Public Class AddressBookTests
 
         SelectNode("Carol")
         ClientHarness.RaiseHandler(_main, "cmsContact_Opening", _main.cmsContact, New CancelEventArgs())
+        Assert.True(ClientHarness.Ui(Function() _main.tssContact1.Available), "the separator under Send Instant Message")
         ClientHarness.Ui(Sub() _main.miContactBlock.PerformClick())
         ClientHarness.WaitFor(Function() Program.MessengerClient.ContactList.BlockList.Any(Function(c) c.PassportName = "carol@example.com"), "Carol blocked")
         ClientHarness.RaiseHandler(_main, "cmsContact_Opening", _main.cmsContact, New CancelEventArgs())

@@ -92,6 +92,63 @@ Public Class ConversationTests
         ClientHarness.UiLater(Sub() _form.bMessageSendNudge.PerformClick())
         ClientHarness.WaitFor(Function() _bobReceived.ToArray().Contains("Alice has sent you a nudge."), "Bob to be nudged")
         ClientHarness.WaitFor(Function() Log().Contains("You sent a nudge."))
+        Assert.True(ClientHarness.Ui(Function() _form.Controls.GetChildIndex(_form.plNudge) < _form.Controls.GetChildIndex(_form.rtbLog)), "the panel over the log")
+    End Sub
+
+    ''' <summary>Opens the emoticon popup from this window's button, checks that it stays open, and picks the first emoticon.</summary>
+    Private Sub PickEmoticon(ByVal window As ConversationForm)
+        ' Where a window manager keeps an active window, a click on the button activates its window first.
+        If ClientHarness.Ui(Function() Form.ActiveForm IsNot Nothing) Then
+            ClientHarness.Ui(Sub() window.Activate())
+            ClientHarness.WaitFor(Function() ClientHarness.Ui(Function() Form.ActiveForm Is window), "the window to be active")
+        End If
+        ClientHarness.Ui(Sub() window.bMessageInsertEmoticon.PerformClick())
+        Dim popup As EmoticonsPopup = ClientHarness.WaitForForm(Of EmoticonsPopup)(Function(p) p.Visible)
+        Threading.Thread.Sleep(500)
+        ClientHarness.Ui(Sub() Application.DoEvents())
+        Assert.True(ClientHarness.Ui(Function() popup.Visible AndAlso window.bMessageInsertEmoticon.Checked), "the popup stays open")
+        ClientHarness.RaiseHandler(popup, "pbEmoticon_Click", ClientHarness.Ui(Function() popup.flpEmoticons.Controls(0)), EventArgs.Empty)
+        ClientHarness.WaitFor(Function() ClientHarness.Ui(Function() Not popup.Visible AndAlso Not window.bMessageInsertEmoticon.Checked), "the popup to close")
+    End Sub
+
+    <Fact>
+    Public Sub EmoticonPopup_StaysOpen_AndThePickGoesOnlyToTheWindowThatOpenedIt()
+        Using carol As MsnClient = ClientHarness.Peer("carol@example.com", "carol")
+            Dim main As MainForm = ClientHarness.MainForm
+            ClientHarness.WaitFor(Function() ClientHarness.FindContact(Program.MessengerClient, "carol@example.com").Status = OnlineStatus.Online, "Carol online")
+            ClientHarness.Ui(Sub() main.cvContacts.SelectedNode = main.cvContacts.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)()).First(Function(n) n.Text = "Carol"))
+            ClientHarness.Ui(Sub() main.miMainActionsSendIm.PerformClick())
+            Dim other As ConversationForm = ClientHarness.WaitForForm(Of ConversationForm)(Function(f) f IsNot _form AndAlso f.Visible)
+
+            PickEmoticon(other)
+            Assert.Equal(1, ClientHarness.Ui(Function() other.rtbMessage.Controls.Count))
+            Assert.Equal(0, ClientHarness.Ui(Function() _form.rtbMessage.Controls.Count))
+
+            ClientHarness.Ui(Sub() _form.Close())
+            PickEmoticon(other)
+            Assert.Equal(2, ClientHarness.Ui(Function() other.rtbMessage.Controls.Count))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Enter_SendsTheMessage_ButNotAnEmptyBox()
+        ClientHarness.RaiseHandler(_form, "rtbMessage_KeyDown", _form.rtbMessage, New KeyEventArgs(Keys.Enter))
+        ClientHarness.Ui(Sub() _form.rtbMessage.SelectedText = "Hi")
+        ClientHarness.RaiseHandler(_form, "rtbMessage_KeyDown", _form.rtbMessage, New KeyEventArgs(Keys.Enter))
+        ClientHarness.WaitFor(Function() _bobReceived.ToArray().Contains("Hi"), "Bob to receive")
+        Assert.Equal({"Hi"}, _bobReceived.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub ViewToolbar_HidingGivesItsPlaceToTheMessageBox_AndShowingRestoresIt()
+        Dim start As Rectangle = ClientHarness.Ui(Function() _form.rtbMessage.Bounds)
+        For Each round As Integer In {1, 2}
+            ClientHarness.Ui(Sub() _form.miMainViewToolbar.Checked = False)
+            Assert.Equal(ClientHarness.Ui(Function() _form.tsMessage.Top), ClientHarness.Ui(Function() _form.rtbMessage.Top))
+            Assert.Equal(start.Bottom, ClientHarness.Ui(Function() _form.rtbMessage.Bottom))
+            ClientHarness.Ui(Sub() _form.miMainViewToolbar.Checked = True)
+            Assert.Equal(start, ClientHarness.Ui(Function() _form.rtbMessage.Bounds))
+        Next
     End Sub
 
 End Class
