@@ -75,6 +75,20 @@ Public Class ConversationForm
         Me.lStatusScrollLock.Text = String.Empty
 
         Me.dlgSaveLog.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
+        ' Mono lays a ToolStripTextBox out at width 0 whatever its Size, so its box keeps the
+        ' designed width of 150.
+        Me.tbLogFindTerm.Control.MinimumSize = New Size(150, 0)
+        ' Mono registers a menu item's shortcut key when the item is added with it, or when it is set
+        ' on an item with a parent, which the Edit menu's items lack in InitializeComponent; and it
+        ' finds the window of an item in a ContextMenuStrip only through a control that held the
+        ' strip. Without both, the Edit menu's keys (Ctrl+F, F3) do nothing.
+        For Each item As ToolStripMenuItem In Me.cmsEdit.Items.OfType(Of ToolStripMenuItem)().ToArray()
+            Dim index As Integer = Me.cmsEdit.Items.IndexOf(item)
+            Me.cmsEdit.Items.Remove(item)
+            Me.cmsEdit.Items.Insert(index, item)
+        Next
+        Me.rtbLog.ContextMenuStrip = Me.cmsEdit
+        Me.rtbLog.ContextMenuStrip = Nothing
 
         For Each family As FontFamily In Drawing.FontFamily.Families
             Dim itemPos As Integer = Me.cbMessageFontName.Items.Add(family.Name)
@@ -159,9 +173,14 @@ Public Class ConversationForm
     End Sub
 
     Protected Function FindTermInLog(ByVal nextTerm As Boolean) As Integer
+        ' Mono's Find throws on an empty term, where .NET finds nothing.
+        If Me.tbLogFindTerm.Text.Length = 0 Then Return -1
         ' A next search starts one past the current selection, capped at the text length.
         ' Otherwise the search starts from the beginning. Returns -1 when nothing is found.
-        Return Me.rtbLog.Find(Me.tbLogFindTerm.Text, IIf(nextTerm, Math.Min(Me.rtbLog.SelectionStart + 1, Me.rtbLog.TextLength), 0), RichTextBoxFinds.None)
+        Dim foundIndex As Integer = Me.rtbLog.Find(Me.tbLogFindTerm.Text, IIf(nextTerm, Math.Min(Me.rtbLog.SelectionStart + 1, Me.rtbLog.TextLength), 0), RichTextBoxFinds.None)
+        ' Mono's Find only returns the index; .NET's also selects the text it finds.
+        If foundIndex <> -1 Then Me.rtbLog.Select(foundIndex, Me.tbLogFindTerm.Text.Length)
+        Return foundIndex
     End Function
 
     Private Sub tbLogFindTerm_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles tbLogFindTerm.KeyDown

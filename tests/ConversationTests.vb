@@ -151,4 +151,29 @@ Public Class ConversationTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub FindInLog_SelectsTheFirstHit_FindNextTheNext_ThenStays_AndAnEmptyTermFindsNothing()
+        Send("hello one")
+        Send("hello two")
+        ClientHarness.WaitFor(Function() Log().Contains("hello two"))
+        Dim text As String = Log()
+        ClientHarness.Ui(Sub() _form.tbLogFindTerm.Text = "hello")
+        Assert.Equal({text.IndexOf("hello"), 5}, ClientHarness.Ui(Function() {_form.rtbLog.SelectionStart, _form.rtbLog.SelectionLength}))
+        ClientHarness.Ui(Sub() _form.miEditFindNext.PerformClick())
+        Assert.Equal({text.LastIndexOf("hello"), 5}, ClientHarness.Ui(Function() {_form.rtbLog.SelectionStart, _form.rtbLog.SelectionLength}))
+        ClientHarness.Ui(Sub() _form.miEditFindNext.PerformClick())
+        Assert.Equal(text.LastIndexOf("hello"), ClientHarness.Ui(Function() _form.rtbLog.SelectionStart))
+        ClientHarness.Ui(Sub() _form.tbLogFindTerm.Text = "")
+    End Sub
+
+    <Fact>
+    Public Sub LogRtf_KeepsTheEmoticonCodes()
+        Send("smile :) sad :(")
+        ClientHarness.WaitFor(Function() ClientHarness.Ui(Function() _form.rtbLog.Controls.Count) = 2)
+        Using reader As New RichTextBox
+            reader.Rtf = ClientHarness.Ui(Function() _form.rtbLog.Rtf)
+            Assert.Contains("smile :) sad :(", reader.Text)
+        End Using
+    End Sub
+
 End Class

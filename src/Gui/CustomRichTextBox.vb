@@ -38,6 +38,20 @@ Namespace Gui
             End Get
         End Property
 
+        ''' <summary>
+        ''' The RTF with each inserted control given back as the code in its Tag: Mono's RTF writer
+        ''' writes a private-use character as \'E000, which reads back as other characters.
+        ''' </summary>
+        Public Shadows ReadOnly Property Rtf() As String
+            Get
+                Dim result As String = MyBase.Rtf
+                For Each placeholder As KeyValuePair(Of Char, Control) In _placeholders
+                    result = result.Replace("\'" & Hex(AscW(placeholder.Key)), CStr(placeholder.Value.Tag))
+                Next
+                Return result
+            End Get
+        End Property
+
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             Me.PlaceControls()
             MyBase.OnTextChanged(e)
