@@ -68,6 +68,11 @@ Public Class ConversationForm
     End Function
 
     Private Sub ConversationForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Mono's default font is wider than the designer's, so the fixed-width lock labels are
+        ' sized to their designer texts before those are cleared.
+        For Each label As ToolStripStatusLabel In New ToolStripStatusLabel() {Me.lStatusNumLock, Me.lStatusCapsLock, Me.lStatusScrollLock}
+            label.Width = TextRenderer.MeasureText(label.Text, label.Font).Width + label.Padding.Horizontal
+        Next
         ' Clears the designer placeholder texts. tmrKeyboardLocks refills the lock labels.
         Me.lMessageStatus.Text = String.Empty
         Me.lStatusNumLock.Text = String.Empty

@@ -176,4 +176,22 @@ Public Class ConversationTests
         End Using
     End Sub
 
+    Private Function LockLabels() As String()
+        ClientHarness.RaiseHandler(_form, "tmrKeyboardLocks_Tick", _form.tmrKeyboardLocks, EventArgs.Empty)
+        Return ClientHarness.Ui(Function() {_form.lStatusNumLock.Text, _form.lStatusCapsLock.Text, _form.lStatusScrollLock.Text})
+    End Function
+
+    <Fact>
+    Public Sub LockKeys_ShowInTheStatusBar_WhileTheirLightsAreOn()
+        Try
+            Process.Start("xdotool", "key Num_Lock Caps_Lock").WaitForExit()
+            Process.Start("xset", "led named ""Scroll Lock""").WaitForExit()
+            ClientHarness.WaitFor(Function() LockLabels().SequenceEqual({"NUM", "CAPS", "SCRL"}), "NUM, CAPS and SCRL")
+        Finally
+            Process.Start("xdotool", "key Num_Lock Caps_Lock").WaitForExit()
+            Process.Start("xset", "-led named ""Scroll Lock""").WaitForExit()
+        End Try
+        ClientHarness.WaitFor(Function() LockLabels().SequenceEqual({"", "", ""}), "the labels to clear")
+    End Sub
+
 End Class
