@@ -10,6 +10,9 @@ Partial Public Class NotifyIconContainer
 
     Public Sub New()
         InitializeComponent()
+        ' Mono's NotifyIcon(IContainer) leaves the container empty, so the icon is added for
+        ' Dispose to take it out of the tray; otherwise the finalizer does, after the message loop.
+        Me.components.Add(Me.niNotifyIcon)
         niNotifyIcon.Icon = MainForm.Icon
         niNotifyIcon.Text = Application.ProductName
         ' The status submenu is MainForm's own cmsStatus, so both menus show the same status

@@ -53,4 +53,34 @@ Public Class StartTests
         Next
         watcher.Dispose()
     End Sub
+
+    Private Shared Function Xdotool(ByVal arguments As String) As String()
+        Using run As Process = Process.Start(New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim lines As String() = run.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            run.WaitForExit()
+            Return lines
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' With a system tray on the display (tests/run.sh starts one), File > Exit ends the client's
+    ''' process, which Mono's finalizer would otherwise keep alive or end with an error.
+    ''' </summary>
+    <Fact>
+    Public Sub FileExit_EndsTheProcess_WithATrayOnTheDisplay()
+        Dim watcher As MsnClient = ClientHarness.Peer("alice@example.com", "alice")
+        Using client As Process = ClientHarness.StartClient("usr:carol@example.com pwd:carol asi")
+            ClientHarness.WaitFor(Function() ClientHarness.FindContact(watcher, "carol@example.com").Status = OnlineStatus.Online, "carol online")
+            ' The mail popup shares the main window's title and takes the focus while it shows.
+            Dim windows As String() = Nothing
+            ClientHarness.WaitFor(Function()
+                                      windows = Xdotool("search --onlyvisible --name ^Messenger.NET$")
+                                      Return windows.Length = 1
+                                  End Function, "the main window alone")
+            Xdotool("windowactivate --sync " & windows(0) & " key --delay 300 alt+f x")
+            Assert.True(client.WaitForExit(10000))
+            Assert.Equal(0, client.ExitCode)
+        End Using
+        watcher.Dispose()
+    End Sub
 End Class

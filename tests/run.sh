@@ -10,7 +10,10 @@ export HOME=$(mktemp -d)
 log="$HOME/xunit.log"
 touch "$log"
 run=(mono "$runner" tests/bin/Debug/net48/MessengerDotNetClient.Tests.dll -noshadow -noappdomain -verbose "$@")
-if [ -z "${DISPLAY:-}" ]; then run=(xvfb-run -a -s "-screen 0 1280x1024x24" "${run[@]}"); fi
+# On its own Xvfb, a desktop's window manager and system tray run beside the tests.
+if [ -z "${DISPLAY:-}" ]; then
+    run=(xvfb-run -a -s "-screen 0 1280x1024x24" sh -c 'openbox & trayer --edge bottom --align right & exec "$@"' desktop "${run[@]}")
+fi
 # The runner can stay alive after its summary (WinForms threads under Mono), so it is ended then.
 setsid "${run[@]}" > "$log" 2>&1 &
 pid=$!
