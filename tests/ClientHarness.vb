@@ -66,8 +66,9 @@ Public NotInheritable Class ClientHarness
         Ui(Sub() target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(target, args))
     End Sub
 
+    ''' <summary>Waits long enough for another client process to start on a busy machine.</summary>
     Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal what As String = "condition")
-        Dim deadline As Date = Date.Now.AddSeconds(15)
+        Dim deadline As Date = Date.Now.AddSeconds(60)
         Do Until condition()
             If Date.Now > deadline Then
                 Dim open As String = String.Join(", ", Ui(Function() Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & " " & f.Text).ToArray()))

@@ -98,7 +98,10 @@ Public Class ConversationTests
     ''' <summary>Opens the emoticon popup from this window's button, checks that it stays open, and picks the first emoticon.</summary>
     Private Sub PickEmoticon(ByVal window As ConversationForm)
         ' Where a window manager keeps an active window, a click on the button activates its window first.
-        If ClientHarness.Ui(Function() Form.ActiveForm IsNot Nothing) Then
+        Dim managed As Boolean = ClientHarness.Ui(Function() Form.ActiveForm IsNot Nothing)
+        ' A notification takes the focus when it shows, which closes the popup: close them first, as a user would.
+        ClientHarness.Ui(Sub() Application.OpenForms.OfType(Of NotificationPopup)().ToList().ForEach(Sub(p) p.Close()))
+        If managed Then
             ClientHarness.Ui(Sub() window.Activate())
             ClientHarness.WaitFor(Function() ClientHarness.Ui(Function() Form.ActiveForm Is window), "the window to be active")
         End If
@@ -115,7 +118,7 @@ Public Class ConversationTests
     Public Sub EmoticonPopup_StaysOpen_AndThePickGoesOnlyToTheWindowThatOpenedIt()
         Using carol As MsnClient = ClientHarness.Peer("carol@example.com", "carol")
             Dim main As MainForm = ClientHarness.MainForm
-            ClientHarness.WaitFor(Function() ClientHarness.FindContact(Program.MessengerClient, "carol@example.com").Status = OnlineStatus.Online, "Carol online")
+            ClientHarness.WaitForForm(Of NotificationPopup)(Function(p) p.MessageText = "Carol has signed in.")
             ClientHarness.Ui(Sub() main.cvContacts.SelectedNode = main.cvContacts.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)()).First(Function(n) n.Text = "Carol"))
             ClientHarness.Ui(Sub() main.miMainActionsSendIm.PerformClick())
             Dim other As ConversationForm = ClientHarness.WaitForForm(Of ConversationForm)(Function(f) f IsNot _form AndAlso f.Visible)

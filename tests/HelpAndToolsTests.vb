@@ -66,8 +66,11 @@ Public Class HelpAndToolsTests
     <Fact>
     Public Sub UrlSettings_KeepTheirDefaults_AcrossASave()
         Dim settings As MessengerDotNet.Client.My.MySettings = MessengerDotNet.Client.My.MySettings.Default
-        settings.Save()
-        settings.Reload()
+        ' On the UI thread, where the client saves them (under Mono, a read of the settings on another thread can fail).
+        ClientHarness.Ui(Sub()
+                             settings.Save()
+                             settings.Reload()
+                         End Sub)
         Assert.Equal("http://forums.example/support", settings.UrlSupportForums)
         Assert.Equal("http://tracker.example/submit-bug", settings.UrlSubmitBug)
     End Sub

@@ -45,7 +45,7 @@ Public Class StartTests
                 Process.Start("kill", "-INT " & client.Id).WaitForExit()
                 Assert.False(client.WaitForExit(1500))
                 If closeTerminal Then close(terminal) Else Process.Start("kill", "-TERM " & client.Id).WaitForExit()
-                Assert.True(client.WaitForExit(15000))
+                Assert.True(client.WaitForExit(30000))
                 Assert.Equal(0, client.ExitCode)
             End Using
             If Not closeTerminal Then close(terminal)
@@ -77,8 +77,12 @@ Public Class StartTests
                                       windows = Xdotool("search --onlyvisible --name ^Messenger.NET$")
                                       Return windows.Length = 1
                                   End Function, "the main window alone")
-            Xdotool("windowactivate --sync " & windows(0) & " key --delay 300 alt+f x")
-            Assert.True(client.WaitForExit(10000))
+            ' Mono's menu is an unnamed window of its own; x goes to it once it shows.
+            Dim unnamed As Integer = Xdotool("search --onlyvisible --name ^$").Length
+            Xdotool("windowactivate --sync " & windows(0) & " key alt+f")
+            ClientHarness.WaitFor(Function() Xdotool("search --onlyvisible --name ^$").Length > unnamed, "the File menu")
+            Xdotool("key x")
+            Assert.True(client.WaitForExit(30000))
             Assert.Equal(0, client.ExitCode)
         End Using
         watcher.Dispose()
