@@ -97,11 +97,10 @@ Public Class ConversationTests
 
     ''' <summary>Opens the emoticon popup from this window's button, checks that it stays open, and picks the first emoticon.</summary>
     Private Sub PickEmoticon(ByVal window As ConversationForm)
+        ' A notification takes the focus as it comes and goes, which closes the popup: the pick waits until they are gone.
+        ClientHarness.WaitFor(Function() ClientHarness.Ui(Function() Not Application.OpenForms.OfType(Of NotificationPopup)().Any()), "the notifications to close")
         ' Where a window manager keeps an active window, a click on the button activates its window first.
-        Dim managed As Boolean = ClientHarness.Ui(Function() Form.ActiveForm IsNot Nothing)
-        ' A notification takes the focus when it shows, which closes the popup: close them first, as a user would.
-        ClientHarness.Ui(Sub() Application.OpenForms.OfType(Of NotificationPopup)().ToList().ForEach(Sub(p) p.Close()))
-        If managed Then
+        If ClientHarness.Ui(Function() Form.ActiveForm IsNot Nothing) Then
             ClientHarness.Ui(Sub() window.Activate())
             ClientHarness.WaitFor(Function() ClientHarness.Ui(Function() Form.ActiveForm Is window), "the window to be active")
         End If
