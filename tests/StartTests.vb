@@ -55,11 +55,15 @@ Public Class StartTests
     End Sub
 
     Private Shared Function Xdotool(ByVal arguments As String) As String()
-        Using run As Process = Process.Start(New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Dim lines As String() = run.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
-            run.WaitForExit()
-            Return lines
-        End Using
+        Do
+            Using run As Process = Process.Start(New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+                Dim lines As String() = run.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                ' A window that goes away while xdotool walks the windows ends it with an X error: it is run again.
+                Dim errors As String = run.StandardError.ReadToEnd()
+                run.WaitForExit()
+                If Not errors.Contains("X Error") Then Return lines
+            End Using
+        Loop
     End Function
 
     ''' <summary>
