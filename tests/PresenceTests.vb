@@ -64,8 +64,10 @@ Public Class PresenceTests
     Public Sub ContactSigningIn_RaisesAPopupThatOpensAConversation()
         _bob.SignOut()
         ClientHarness.WaitFor(Function() ClientHarness.Ui(Function() Program.MessengerClient.ContactList.AddressBookContacts.First(Function(c) c.PassportName = "bob@example.com").Status = OnlineStatus.Offline))
+        ' The popup of Bob's first sign-in may still be open, or closing, when he signs in again.
+        Dim earlier As List(Of NotificationPopup) = ClientHarness.Ui(Function() Application.OpenForms.OfType(Of NotificationPopup)().ToList())
         Using again As MsnClient = ClientHarness.Peer("bob@example.com", "bob")
-            Dim popup As NotificationPopup = ClientHarness.WaitForForm(Of NotificationPopup)(Function(p) p.MessageText = "Bob has signed in.")
+            Dim popup As NotificationPopup = ClientHarness.WaitForForm(Of NotificationPopup)(Function(p) p.MessageText = "Bob has signed in." AndAlso Not earlier.Contains(p))
             ClientHarness.WaitFor(Function() ClientHarness.Ui(Function() popup.Height) > 50, "the popup to rise")
             Assert.Equal(NotificationPopup.PopupNotificationType.ContactSignedIn, popup.NotificationType)
             ClientHarness.RaiseHandler(popup, "lbMessage_Click", popup.lbMessage, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
