@@ -75,8 +75,10 @@ Public Class StartTests
         Dim watcher As MsnClient = ClientHarness.Peer("alice@example.com", "alice")
         Using client As Process = ClientHarness.StartClient("usr:carol@example.com pwd:carol asi")
             ClientHarness.WaitFor(Function() ClientHarness.FindContact(watcher, "carol@example.com").Status = OnlineStatus.Online, "carol online")
-            ' The mail popup shares the main window's title and takes the focus while it shows.
+            ' The mail popup shares the main window's title and takes the focus while it shows:
+            ' the keys go to the main window once the popup has come and gone.
             Dim windows As String() = Nothing
+            ClientHarness.WaitFor(Function() Xdotool("search --onlyvisible --name ^Messenger.NET$").Length = 2, "the mail popup")
             ClientHarness.WaitFor(Function()
                                       windows = Xdotool("search --onlyvisible --name ^Messenger.NET$")
                                       Return windows.Length = 1
