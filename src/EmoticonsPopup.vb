@@ -9,6 +9,8 @@ Public Class EmoticonsPopup
     Protected _activeEmoticon As EmoticonInfo
 
     Private Sub EmoticonsPopup_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Mono raises Load again for each new window (see ParentChanged): the grid is built once.
+        If flpEmoticons.Controls.Count > 0 Then Exit Sub
         Dim emotSize As Size = Program.EmoticonsSize
         Dim flpPadding As New Padding(2)
         Dim pbMargin As New Padding(4)
@@ -54,6 +56,17 @@ Public Class EmoticonsPopup
                 emot.ImageResourceStream.Dispose()
             End If
         Next
+    End Sub
+
+    Private Sub EmoticonsPopup_ParentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.ParentChanged
+        ' Mono moves a form's X window under a hidden, unmapped window when its owner lets it go (a new
+        ' owner, or the owner closing) and never moves it back: the popup takes a new window, at once
+        ' while it shows, else at its next Show.
+        If Me.Visible Then
+            Me.RecreateHandle()
+        ElseIf Me.IsHandleCreated Then
+            Me.DestroyHandle()
+        End If
     End Sub
 
     Private Sub flpEmoticons_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles flpEmoticons.Paint

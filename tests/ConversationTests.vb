@@ -106,6 +106,8 @@ Public Class ConversationTests
         End If
         ClientHarness.Ui(Sub() window.bMessageInsertEmoticon.PerformClick())
         Dim popup As EmoticonsPopup = ClientHarness.WaitForForm(Of EmoticonsPopup)(Function(p) p.Visible)
+        ClientHarness.WaitFor(Function() IsViewable(popup), "the popup to show on the screen")
+        Assert.Equal(Program.Emoticons.Count, ClientHarness.Ui(Function() popup.flpEmoticons.Controls.Count))
         Threading.Thread.Sleep(500)
         ClientHarness.Ui(Sub() Application.DoEvents())
         Assert.True(ClientHarness.Ui(Function() popup.Visible AndAlso window.bMessageInsertEmoticon.Checked), "the popup stays open")
@@ -113,8 +115,16 @@ Public Class ConversationTests
         ClientHarness.WaitFor(Function() ClientHarness.Ui(Function() Not popup.Visible AndAlso Not window.bMessageInsertEmoticon.Checked), "the popup to close")
     End Sub
 
+    ''' <summary>Whether the X server shows the window: under Mono a Visible form can lie under an unmapped window.</summary>
+    Private Function IsViewable(ByVal window As Form) As Boolean
+        Dim handle As IntPtr = ClientHarness.Ui(Function() window.Handle)
+        Using xwininfo As Process = Process.Start(New ProcessStartInfo("xwininfo", "-id " & handle.ToInt64()) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Return xwininfo.StandardOutput.ReadToEnd().Contains("Map State: IsViewable")
+        End Using
+    End Function
+
     <Fact>
-    Public Sub EmoticonPopup_StaysOpen_AndThePickGoesOnlyToTheWindowThatOpenedIt()
+    Public Sub EmoticonPopup_StaysOpen_ThePickGoesOnlyToTheWindowThatOpenedIt_AndItShowsAfterThatWindowCloses()
         Using carol As MsnClient = ClientHarness.Peer("carol@example.com", "carol")
             Dim main As MainForm = ClientHarness.MainForm
             ClientHarness.WaitForForm(Of NotificationPopup)(Function(p) p.MessageText = "Carol has signed in.")
@@ -126,9 +136,17 @@ Public Class ConversationTests
             Assert.Equal(1, ClientHarness.Ui(Function() other.rtbMessage.Controls.Count))
             Assert.Equal(0, ClientHarness.Ui(Function() _form.rtbMessage.Controls.Count))
 
-            ClientHarness.Ui(Sub() _form.Close())
-            PickEmoticon(other)
-            Assert.Equal(2, ClientHarness.Ui(Function() other.rtbMessage.Controls.Count))
+            ' The popup's owner closes: the window open all along picks from it, then a new window takes it from that one.
+            Dim popup As EmoticonsPopup = ClientHarness.Ui(Function() Application.OpenForms.OfType(Of EmoticonsPopup)().Single())
+            ClientHarness.Ui(Sub() other.Close())
+            Assert.False(IsViewable(popup), "no popup shows as its owner closes")
+            PickEmoticon(_form)
+            Assert.Equal(1, ClientHarness.Ui(Function() _form.rtbMessage.Controls.Count))
+            ClientHarness.Ui(Sub() main.miMainActionsSendIm.PerformClick())
+            Dim again As ConversationForm = ClientHarness.WaitForForm(Of ConversationForm)(Function(f) f IsNot _form AndAlso f IsNot other AndAlso f.Visible)
+            PickEmoticon(again)
+            Assert.Equal(1, ClientHarness.Ui(Function() again.rtbMessage.Controls.Count))
+            Assert.Equal(1, ClientHarness.Ui(Function() _form.rtbMessage.Controls.Count))
         End Using
     End Sub
 
