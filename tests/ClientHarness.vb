@@ -153,6 +153,18 @@ Public NotInheritable Class ClientHarness
         Return client
     End Function
 
+    Public Shared Function Xdotool(ByVal arguments As String) As String()
+        Do
+            Using run As Process = Process.Start(New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+                Dim lines As String() = run.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                ' A window that goes away while xdotool walks the windows ends it with an X error: it is run again.
+                Dim errors As String = run.StandardError.ReadToEnd()
+                run.WaitForExit()
+                If Not errors.Contains("X Error") Then Return lines
+            End Using
+        Loop
+    End Function
+
     Public Shared Function FindContact(ByVal client As MsnClient, ByVal passport As String) As Contact
         Return Contact.FindByPassportName(client.ContactList.AddressBookContacts, passport)
     End Function

@@ -99,9 +99,10 @@ Public Class ConversationTests
     Private Sub PickEmoticon(ByVal window As ConversationForm)
         ' A notification takes the focus as it comes and goes, which closes the popup: the pick waits until they are gone.
         ClientHarness.WaitFor(Function() ClientHarness.Ui(Function() Not Application.OpenForms.OfType(Of NotificationPopup)().Any()), "the notifications to close")
-        ' Where a window manager keeps an active window, a click on the button activates its window first.
+        ' Where a window manager keeps an active window, a click on the button activates its window first:
+        ' the manager is asked, and waited for, so that no late activation takes the focus from the popup.
         If ClientHarness.Ui(Function() Form.ActiveForm IsNot Nothing) Then
-            ClientHarness.Ui(Sub() window.Activate())
+            ClientHarness.Xdotool("search --name ""^" & ClientHarness.Ui(Function() window.Text).Replace("[", "\[") & "$"" windowactivate --sync")
             ClientHarness.WaitFor(Function() ClientHarness.Ui(Function() Form.ActiveForm Is window), "the window to be active")
         End If
         ClientHarness.Ui(Sub() window.bMessageInsertEmoticon.PerformClick())

@@ -54,18 +54,6 @@ Public Class StartTests
         watcher.Dispose()
     End Sub
 
-    Private Shared Function Xdotool(ByVal arguments As String) As String()
-        Do
-            Using run As Process = Process.Start(New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
-                Dim lines As String() = run.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
-                ' A window that goes away while xdotool walks the windows ends it with an X error: it is run again.
-                Dim errors As String = run.StandardError.ReadToEnd()
-                run.WaitForExit()
-                If Not errors.Contains("X Error") Then Return lines
-            End Using
-        Loop
-    End Function
-
     ''' <summary>
     ''' With a system tray on the display (tests/run.sh starts one), File > Exit ends the client's
     ''' process, which Mono's finalizer would otherwise keep alive or end with an error.
@@ -78,16 +66,16 @@ Public Class StartTests
             ' The mail popup shares the main window's title and takes the focus while it shows:
             ' the keys go to the main window once the popup has come and gone.
             Dim windows As String() = Nothing
-            ClientHarness.WaitFor(Function() Xdotool("search --onlyvisible --name ^Messenger.NET$").Length = 2, "the mail popup")
+            ClientHarness.WaitFor(Function() ClientHarness.Xdotool("search --onlyvisible --name ^Messenger.NET$").Length = 2, "the mail popup")
             ClientHarness.WaitFor(Function()
-                                      windows = Xdotool("search --onlyvisible --name ^Messenger.NET$")
+                                      windows = ClientHarness.Xdotool("search --onlyvisible --name ^Messenger.NET$")
                                       Return windows.Length = 1
                                   End Function, "the main window alone")
             ' Mono's menu is an unnamed window of its own; x goes to it once it shows.
-            Dim unnamed As Integer = Xdotool("search --onlyvisible --name ^$").Length
-            Xdotool("windowactivate --sync " & windows(0) & " key alt+f")
-            ClientHarness.WaitFor(Function() Xdotool("search --onlyvisible --name ^$").Length > unnamed, "the File menu")
-            Xdotool("key x")
+            Dim unnamed As Integer = ClientHarness.Xdotool("search --onlyvisible --name ^$").Length
+            ClientHarness.Xdotool("windowactivate --sync " & windows(0) & " key alt+f")
+            ClientHarness.WaitFor(Function() ClientHarness.Xdotool("search --onlyvisible --name ^$").Length > unnamed, "the File menu")
+            ClientHarness.Xdotool("key x")
             Assert.True(client.WaitForExit(30000))
             Assert.Equal(0, client.ExitCode)
         End Using
