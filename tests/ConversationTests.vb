@@ -131,7 +131,8 @@ Public Class ConversationTests
             ClientHarness.WaitForForm(Of NotificationPopup)(Function(p) p.MessageText = "Carol has signed in.")
             ClientHarness.Ui(Sub() main.cvContacts.SelectedNode = main.cvContacts.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)()).First(Function(n) n.Text = "Carol"))
             ClientHarness.Ui(Sub() main.miMainActionsSendIm.PerformClick())
-            Dim other As ConversationForm = ClientHarness.WaitForForm(Of ConversationForm)(Function(f) f IsNot _form AndAlso f.Visible)
+            ' Each window is taken once Carol has joined: the window manager finds it by that title.
+            Dim other As ConversationForm = ClientHarness.WaitForForm(Of ConversationForm)(Function(f) f IsNot _form AndAlso f.Visible AndAlso f.Text = "Carol [carol@example.com]")
 
             PickEmoticon(other)
             Assert.Equal(1, ClientHarness.Ui(Function() other.rtbMessage.Controls.Count))
@@ -144,7 +145,7 @@ Public Class ConversationTests
             PickEmoticon(_form)
             Assert.Equal(1, ClientHarness.Ui(Function() _form.rtbMessage.Controls.Count))
             ClientHarness.Ui(Sub() main.miMainActionsSendIm.PerformClick())
-            Dim again As ConversationForm = ClientHarness.WaitForForm(Of ConversationForm)(Function(f) f IsNot _form AndAlso f IsNot other AndAlso f.Visible)
+            Dim again As ConversationForm = ClientHarness.WaitForForm(Of ConversationForm)(Function(f) f IsNot _form AndAlso f IsNot other AndAlso f.Visible AndAlso f.Text = "Carol [carol@example.com]")
             PickEmoticon(again)
             Assert.Equal(1, ClientHarness.Ui(Function() again.rtbMessage.Controls.Count))
             Assert.Equal(1, ClientHarness.Ui(Function() _form.rtbMessage.Controls.Count))
