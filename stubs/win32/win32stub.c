@@ -4,14 +4,17 @@
  * user32's FlashWindowEx. app.config beside it sends those names here.
  *
  * The terminal the program was started from is its console, so the console calls succeed and
- * there is no console window. Console control handlers are called, as on Windows, from a thread
- * of their own: CTRL_C (0) on SIGINT, CTRL_CLOSE (2) on SIGHUP, CTRL_SHUTDOWN (6) on SIGTERM.
+ * there is no console window. Console control handlers are called, as on Windows, on a thread made
+ * for each event, which ends after them: CTRL_C (0) on SIGINT, CTRL_CLOSE (2) on SIGHUP,
+ * CTRL_SHUTDOWN (6) on SIGTERM. So no thread that has run a handler stays blocked on the signal pipe,
+ * where Mono would wait for it at exit.
  * After SIGHUP, writes to the console go nowhere.
  */
 #include <fcntl.h>
 #include <pthread.h>
 #include <signal.h>
 #include <stddef.h>
+#include <stdint.h>
 #include <unistd.h>
 
 typedef int (*ctrl_handler)(unsigned int ctrl_type);
@@ -44,29 +47,37 @@ static void on_signal(int sig)
     (void)written;
 }
 
+static void *run_handlers(void *arg)
+{
+    int sig = (int)(intptr_t)arg;
+    unsigned int ctrl_type = sig == SIGINT ? 0 : sig == SIGHUP ? 2 : 6;
+    ctrl_handler current[MAX_HANDLERS];
+    int count, handled = 0;
+
+    pthread_mutex_lock(&handlers_lock);
+    count = handler_count;
+    for (int i = 0; i < count; i++)
+        current[i] = handlers[i];
+    pthread_mutex_unlock(&handlers_lock);
+
+    /* The last handler added is asked first; the first one that handles the event ends the list. */
+    for (int i = count - 1; i >= 0 && !handled; i--)
+        handled = current[i](ctrl_type);
+    if (!handled) {
+        signal(sig, SIG_DFL);
+        raise(sig);
+    }
+    return NULL;
+}
+
 static void *dispatch_signals(void *arg)
 {
     unsigned char sig;
+    pthread_t thread;
     (void)arg;
-    while (read(signal_pipe[0], &sig, 1) == 1) {
-        unsigned int ctrl_type = sig == SIGINT ? 0 : sig == SIGHUP ? 2 : 6;
-        ctrl_handler current[MAX_HANDLERS];
-        int count, handled = 0;
-
-        pthread_mutex_lock(&handlers_lock);
-        count = handler_count;
-        for (int i = 0; i < count; i++)
-            current[i] = handlers[i];
-        pthread_mutex_unlock(&handlers_lock);
-
-        /* The last handler added is asked first; the first one that handles the event ends the list. */
-        for (int i = count - 1; i >= 0 && !handled; i--)
-            handled = current[i](ctrl_type);
-        if (!handled) {
-            signal(sig, SIG_DFL);
-            raise(sig);
-        }
-    }
+    while (read(signal_pipe[0], &sig, 1) == 1)
+        if (pthread_create(&thread, NULL, run_handlers, (void *)(intptr_t)sig) == 0)
+            pthread_detach(thread);
     return NULL;
 }
 
