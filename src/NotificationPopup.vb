@@ -68,9 +68,9 @@ Public Class NotificationPopup
         ' The popup starts with zero height, and tmrAnimate, enabled in the designer, grows it
         ' upward every 20 ms.
         Me.Height = 0
-        ' With Height at 0, the stacking term is 0 and (0 + H) Mod H is 0, so Top lands on the
-        ' working-area bottom.
-        Me.Top = desktopRectangle.Bottom - (popupCount * Me.Height + desktopRectangle.Height) Mod desktopRectangle.Height - Me.Height
+        ' Each popup already open moves this one up by the full height, so they stack from the
+        ' working-area bottom and wrap around at its top.
+        Me.Top = desktopRectangle.Bottom - (popupCount * _formHeight + desktopRectangle.Height) Mod desktopRectangle.Height - Me.Height
         Me.Left = desktopRectangle.Right - (popupCount * Me.Width + desktopRectangle.Height) \ desktopRectangle.Height - Me.Width
 
         ' This bottom edge stays fixed while the animation changes Top and Height.

@@ -64,11 +64,13 @@ Public Class PresenceTests
     Public Sub ContactSigningIn_RaisesAPopupThatOpensAConversation()
         _bob.SignOut()
         ClientHarness.WaitFor(Function() ClientHarness.Ui(Function() Program.MessengerClient.ContactList.AddressBookContacts.First(Function(c) c.PassportName = "bob@example.com").Status = OnlineStatus.Offline))
-        ' The popup of Bob's first sign-in may still be open, or closing, when he signs in again.
-        Dim earlier As List(Of NotificationPopup) = ClientHarness.Ui(Function() Application.OpenForms.OfType(Of NotificationPopup)().ToList())
-        Using again As MsnClient = ClientHarness.Peer("bob@example.com", "bob")
-            Dim popup As NotificationPopup = ClientHarness.WaitForForm(Of NotificationPopup)(Function(p) p.MessageText = "Bob has signed in." AndAlso Not earlier.Contains(p))
-            ClientHarness.WaitFor(Function() ClientHarness.Ui(Function() popup.Height) > 50, "the popup to rise")
+        ' The popups of the sign-ins so far are waited out, so that the next two are the only ones and stack.
+        ClientHarness.WaitFor(Function() ClientHarness.Ui(Function() Not Application.OpenForms.OfType(Of NotificationPopup)().Any()), "the earlier popups to close")
+        Using again As MsnClient = ClientHarness.Peer("bob@example.com", "bob"), carol As MsnClient = ClientHarness.Peer("carol@example.com", "carol")
+            Dim popup As NotificationPopup = ClientHarness.WaitForForm(Of NotificationPopup)(Function(p) p.MessageText = "Bob has signed in.")
+            Dim carolsPopup As NotificationPopup = ClientHarness.WaitForForm(Of NotificationPopup)(Function(p) p.MessageText = "Carol has signed in.")
+            ClientHarness.WaitFor(Function() ClientHarness.Ui(Function() popup.Height > 50 AndAlso carolsPopup.Height > 50), "the popups to rise")
+            Assert.False(ClientHarness.Ui(Function() popup.Bounds.IntersectsWith(carolsPopup.Bounds)), "popups open together overlap")
             Assert.Equal(NotificationPopup.PopupNotificationType.ContactSignedIn, popup.NotificationType)
             ClientHarness.RaiseHandler(popup, "lbMessage_Click", popup.lbMessage, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
             Dim conversation As ConversationForm = ClientHarness.WaitForForm(Of ConversationForm)()
