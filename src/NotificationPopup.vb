@@ -103,12 +103,15 @@ Public Class NotificationPopup
         stringFormatCaption.LineAlignment = StringAlignment.Center
         Dim fontTitle As New Font(Me.Font.FontFamily, 9.0F, FontStyle.Bold)
 
-        e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(223, 223, 223)), _titleBarBounds)
+        Dim brushTitleBar As New SolidBrush(Color.FromArgb(223, 223, 223))
+        e.Graphics.FillRectangle(brushTitleBar, _titleBarBounds)
         e.Graphics.DrawIcon(Me.Icon, New Rectangle(_titleBarPadding.Left, _titleBarPadding.Top, _iconSize.Width, _iconSize.Height))
         e.Graphics.DrawString(Me.Text, fontTitle, Brushes.DarkSlateBlue, _titleBarBounds.X + _titleBarPadding.Left + _iconSize.Width + 2, _titleBarPadding.Top)
         ControlPaint.DrawBorder(e.Graphics, Me.ClientRectangle, Color.DarkGray, ButtonBorderStyle.Solid)
         e.Graphics.DrawLine(Pens.DarkGray, Me.ClientRectangle.Left, _titleBarBounds.Bottom, Me.ClientRectangle.Right, _titleBarBounds.Bottom)
         fontCaption.Dispose()
+        fontTitle.Dispose()
+        brushTitleBar.Dispose()
         stringFormatCaption.Dispose()
     End Sub
 
