@@ -110,7 +110,7 @@ Public Class ConversationForm
         Me.UpdateTextFonts()
 
         ' EmoticonsPopup is one default instance shared by every conversation window. Each window
-        ' subscribes here when it loads.
+        ' subscribes here when it loads, and unsubscribes when it closes.
         AddHandler EmoticonsPopup.EmoticonSelected, AddressOf Me.EmoticonsPopup_EmoticonSelected
         AddHandler EmoticonsPopup.GotFocus, AddressOf Me.EmoticonsPopup_GotFocus
         AddHandler EmoticonsPopup.LostFocus, AddressOf Me.EmoticonsPopup_LostFocus
@@ -124,6 +124,9 @@ Public Class ConversationForm
     End Sub
 
     Private Sub ConversationForm_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler EmoticonsPopup.EmoticonSelected, AddressOf Me.EmoticonsPopup_EmoticonSelected
+        RemoveHandler EmoticonsPopup.GotFocus, AddressOf Me.EmoticonsPopup_GotFocus
+        RemoveHandler EmoticonsPopup.LostFocus, AddressOf Me.EmoticonsPopup_LostFocus
         If Me._convClient IsNot Nothing Then
             Me._convClient.Dispose()
         End If

@@ -141,6 +141,8 @@ Public Class ConversationTests
             ' The popup's owner closes: the window open all along picks from it, then a new window takes it from that one.
             Dim popup As EmoticonsPopup = ClientHarness.Ui(Function() Application.OpenForms.OfType(Of EmoticonsPopup)().Single())
             ClientHarness.Ui(Sub() other.Close())
+            Dim selected As [Delegate] = GetType(EmoticonsPopup).GetField("EmoticonSelectedEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(popup)
+            Assert.DoesNotContain(other, selected.GetInvocationList().Select(Function(d) d.Target))
             Assert.False(IsViewable(popup), "no popup shows as its owner closes")
             PickEmoticon(_form)
             Assert.Equal(1, ClientHarness.Ui(Function() _form.rtbMessage.Controls.Count))
