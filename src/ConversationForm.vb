@@ -670,6 +670,7 @@ Public Class ConversationForm
     End Sub
 
     Private Sub tmrTypingUser_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        DirectCast(sender, Timer).Stop()
         Me.lMessageStatus.Text = String.Empty
     End Sub
 
@@ -741,7 +742,7 @@ Public Class ConversationForm
 
             ' Each sender gets one typing timer, kept in components under the passport name. Any
             ' earlier timer for that sender is stopped, disposed and removed first. The new timer
-            ' clears the status after the same 6000 ms used by the outgoing typing timer.
+            ' clears the status once, after the same 6000 ms used by the outgoing typing timer.
             Dim tmr As Timer = DirectCast(Me.components.Components.Item(e.Sender.PassportName), Timer)
             If tmr IsNot Nothing Then
                 tmr.Stop()

@@ -56,6 +56,33 @@ Public Class ConversationTests
     End Sub
 
     <Fact>
+    Public Sub Typing_OfEachParticipant_ClearsAfterItsOwnTime()
+        Using carol As MsnClient = ClientHarness.Peer("carol@example.com", "carol")
+            Dim carolConversation As ConversationClient = Nothing
+            AddHandler carol.ConversationStarted, Sub(s, e) carolConversation = e.ConversationClient
+            Dim bobAlone As ConversationClient = _bobConversation
+            Dim bob As Contact = ClientHarness.FindContact(Program.MessengerClient, "bob@example.com")
+            Dim carolAtAlice As Contact = ClientHarness.FindContact(Program.MessengerClient, "carol@example.com")
+            ClientHarness.WaitFor(Function() carolAtAlice.Status = OnlineStatus.Online, "Carol online at Alice's")
+            ClientHarness.Ui(Sub() Program.MessengerClient.StartNewConversation({bob, carolAtAlice}))
+            Dim group As ConversationForm = ClientHarness.WaitForForm(Of ConversationForm)(Function(f) f.ConversationClient.Participants.Count = 2)
+            ClientHarness.WaitFor(Function() carolConversation IsNot Nothing AndAlso _bobConversation IsNot bobAlone, "Bob and Carol to join")
+            Dim status As Func(Of String) = Function() ClientHarness.Ui(Function() group.lMessageStatus.Text)
+
+            _bobConversation.SendTypingUserNotification()
+            ClientHarness.WaitFor(Function() status() = "Bob is typing a message.")
+            ClientHarness.WaitFor(Function() status() = "", "Bob's typing timer")
+            ' Carol types halfway to the next tick that Bob's timer would have, and her notice outlives that tick.
+            Threading.Thread.Sleep(3000)
+            carolConversation.SendTypingUserNotification()
+            ClientHarness.WaitFor(Function() status() = "Carol is typing a message.")
+            Threading.Thread.Sleep(4500)
+            Assert.Equal("Carol is typing a message.", status())
+            ClientHarness.Ui(Sub() group.Close())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Emoticons_TurnIntoPictures_WhileTheSentAndSavedTextKeepsTheCode()
         ClientHarness.Ui(Sub() _form.rtbMessage.SelectedText = "smile :) please")
         Assert.Equal(1, ClientHarness.Ui(Function() _form.rtbMessage.Controls.OfType(Of PictureBox)().Count()))
