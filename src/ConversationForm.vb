@@ -271,9 +271,9 @@ Public Class ConversationForm
     End Sub
 
     Protected Function GetTextForPicture(ByVal index As Integer) As String
-        Dim emoticonInfo As EmoticonInfo = DirectCast(Me.rtbMessage.Controls.Item(index).Tag, EmoticonInfo)
+        Dim emoticonCode As String = CStr(Me.rtbMessage.Controls.Item(index).Tag)
 
-        Return emoticonInfo.QuickText
+        Return emoticonCode
     End Function
 
     Private Sub cbMessageFontName_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbMessageFontName.LostFocus
