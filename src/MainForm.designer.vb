@@ -138,7 +138,7 @@ Partial Class MainForm
         'cmsContact
         '
         Me.cmsContact.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.miContactSendIm, Me.tssContact1, Me.miContactRename, Me.miContactEdit, Me.miContactBlock, Me.miContactDelete})
-        Me.cmsContact.Name = "cmsGroup"
+        Me.cmsContact.Name = "cmsContact"
         Me.cmsContact.Size = New System.Drawing.Size(196, 120)
         '
         'miContactSendIm
