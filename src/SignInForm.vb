@@ -70,8 +70,8 @@ Public Class SignInForm
     Protected Sub SaveSignInDetails()
         ' An existing entry is removed before the insert, so each passport name appears once and
         ' the most recently used one is first.
-        If (cbPassportName.SelectedIndex <> -1) Then
-            _signInDetails.RemoveAt(cbPassportName.SelectedIndex)
+        If (cbPassportName.FindStringExact(cbPassportName.Text) <> -1) Then
+            _signInDetails.RemoveAt(cbPassportName.FindStringExact(cbPassportName.Text))
         End If
         ' Password is stored only when Save Password is checked; otherwise the entry keeps the
         ' name with Nothing as the password.
