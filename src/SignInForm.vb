@@ -70,8 +70,9 @@ Public Class SignInForm
     Protected Sub SaveSignInDetails()
         ' An existing entry is removed before the insert, so each passport name appears once and
         ' the most recently used one is first.
-        If (cbPassportName.FindStringExact(cbPassportName.Text) <> -1) Then
-            _signInDetails.RemoveAt(cbPassportName.FindStringExact(cbPassportName.Text))
+        Dim savedIndex As Integer = cbPassportName.FindStringExact(cbPassportName.Text)
+        If (savedIndex <> -1) Then
+            _signInDetails.RemoveAt(savedIndex)
         End If
         ' Password is stored only when Save Password is checked; otherwise the entry keeps the
         ' name with Nothing as the password.
