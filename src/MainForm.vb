@@ -233,8 +233,8 @@ Public Class MainForm
         Dim dia As New AddGroupDialog
         If dia.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             ' Duplicate group names are rejected here, before GroupAdd is called.
-            Dim tBlah As Group = Group.FindByName(Me._msgrClient.ContactList.AddressBookGroups, dia.GroupName)
-            If tBlah Is Nothing Then
+            Dim existingGroup As Group = Group.FindByName(Me._msgrClient.ContactList.AddressBookGroups, dia.GroupName)
+            If existingGroup Is Nothing Then
                 Me._msgrClient.ContactList.GroupAdd(dia.GroupName)
             Else
                 MessageBox.Show(String.Format("A group with the name ""{0}"" already exists in yourcontact list." & Environment.NewLine & "Please specify a unique name for the group.", dia.GroupName), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -434,8 +434,8 @@ Public Class MainForm
         Dim msgBalloon As NotificationPopup = DirectCast(sender, NotificationPopup)
         Select Case msgBalloon.NotificationType
             Case NotificationPopup.PopupNotificationType.ContactSignedIn
-                Dim tContacr As Contact = DirectCast(msgBalloon.Tag, Contact)
-                Me._msgrClient.StartNewConversation(New Contact() {tContacr})
+                Dim signedInContact As Contact = DirectCast(msgBalloon.Tag, Contact)
+                Me._msgrClient.StartNewConversation(New Contact() {signedInContact})
             Case NotificationPopup.PopupNotificationType.InitialEmailCount
             Case NotificationPopup.PopupNotificationType.NewEmailReceived
         End Select
@@ -634,9 +634,9 @@ Public Class MainForm
     ''' </summary>
     Private Sub _contactList_ContactAddCompleted(ByVal sender As Object, ByVal e As ContactEventArgs) Handles _contactList.ContactAddCompleted
         If e.Contact.Groups.Count > 0 Then
-            Dim groupg As Group() = e.Contact.Groups.ToArray
+            Dim groups As Group() = e.Contact.Groups.ToArray
             e.Contact.Groups.Clear()
-            e.Contact.AddToGroups(groupg)
+            e.Contact.AddToGroups(groups)
         End If
     End Sub
 #End Region
