@@ -85,7 +85,7 @@ Public Class NotificationPopup
            Me._titleBarBounds.Top + Me._titleBarPadding.Top, _
            rectIconSize.Width, rectIconSize.Height)
 
-        Me.lbMessage.Location = New Point(lbMessage.Left, Math.Min(_lbMessage.Top + (_formHeight - lbMessage.Top) / 2 - lbMessage.Height / 2, _formHeight - lbMessage.Top - 1))
+        Me.lbMessage.Location = New Point(lbMessage.Left, Math.Min(lbMessage.Top + (_formHeight - lbMessage.Top) / 2 - lbMessage.Height / 2, _formHeight - lbMessage.Top - 1))
 
     End Sub
 
@@ -97,10 +97,6 @@ Public Class NotificationPopup
     ''' FormBorderStyle is None, so this handler draws the only title bar and frame.
     ''' </summary>
     Private Sub NotificationPopup_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        Dim fontCaption As New Font(Me.Font, FontStyle.Bold)
-        Dim stringFormatCaption As New StringFormat
-        stringFormatCaption.Alignment = StringAlignment.Center
-        stringFormatCaption.LineAlignment = StringAlignment.Center
         Dim fontTitle As New Font(Me.Font.FontFamily, 9.0F, FontStyle.Bold)
 
         Dim brushTitleBar As New SolidBrush(Color.FromArgb(223, 223, 223))
@@ -109,10 +105,8 @@ Public Class NotificationPopup
         e.Graphics.DrawString(Me.Text, fontTitle, Brushes.DarkSlateBlue, _titleBarBounds.X + _titleBarPadding.Left + _iconSize.Width + 2, _titleBarPadding.Top)
         ControlPaint.DrawBorder(e.Graphics, Me.ClientRectangle, Color.DarkGray, ButtonBorderStyle.Solid)
         e.Graphics.DrawLine(Pens.DarkGray, Me.ClientRectangle.Left, _titleBarBounds.Bottom, Me.ClientRectangle.Right, _titleBarBounds.Bottom)
-        fontCaption.Dispose()
         fontTitle.Dispose()
         brushTitleBar.Dispose()
-        stringFormatCaption.Dispose()
     End Sub
 
     Private Sub bClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bClose.Click
@@ -137,21 +131,21 @@ Public Class NotificationPopup
     Private Sub tmrAnimate_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrAnimate.Tick
         ' The step is 10 pixels per 20 ms tick, about 500 pixels per second. It moves up while
         ' expanding and down while collapsing.
-        Dim _nextYPos As Integer = Me.Top + 10 * IIf(_isExpanding, -1, 1)
+        Dim nextYPos As Integer = Me.Top + 10 * IIf(_isExpanding, -1, 1)
 
         ' When fully expanded, clamp to _formHeight and hand over to tmrCloseForm, which waits
         ' 8000 ms before collapsing.
-        If _formBottom - _nextYPos >= _formHeight Then
-            _nextYPos = _formBottom - _formHeight
+        If _formBottom - nextYPos >= _formHeight Then
+            nextYPos = _formBottom - _formHeight
 
             tmrAnimate.Stop()
             tmrCloseForm.Start()
-        ElseIf _formBottom - _nextYPos < 0 Then
+        ElseIf _formBottom - nextYPos < 0 Then
             Me.Close()
             Return
         End If
 
-        Me.Bounds = New Rectangle(Me.Bounds.X, _nextYPos, Me.Bounds.Width, _formBottom - _nextYPos)
+        Me.Bounds = New Rectangle(Me.Bounds.X, nextYPos, Me.Bounds.Width, _formBottom - nextYPos)
 
         ' The title bar and border come from the Paint handler, so each resize needs a repaint.
         Me.Invalidate()
