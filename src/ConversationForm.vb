@@ -96,7 +96,7 @@ Public Class ConversationForm
         Me.rtbLog.ContextMenuStrip = Nothing
 
         For Each family As FontFamily In Drawing.FontFamily.Families
-            Dim itemPos As Integer = Me.cbMessageFontName.Items.Add(family.Name)
+            Me.cbMessageFontName.Items.Add(family.Name)
         Next family
         Me.cbMessageFontName.Text = Me.rtbMessage.Font.Name
         Me.cbMessageFontSize.Text = Me.rtbMessage.Font.Size
@@ -142,8 +142,6 @@ Public Class ConversationForm
         Dim dr As DialogResult = Me.dlgSaveLog.ShowDialog()
 
         If dr = DialogResult.OK Then
-            Dim fiExtension As String = System.IO.Path.GetExtension(Me.dlgSaveLog.FileName).ToLower
-
             Try
                 Dim fs As New System.IO.FileStream(Me.dlgSaveLog.FileName, IO.FileMode.Create, IO.FileAccess.Write)
 
@@ -271,9 +269,7 @@ Public Class ConversationForm
     End Sub
 
     Protected Function GetTextForPicture(ByVal index As Integer) As String
-        Dim emoticonCode As String = CStr(Me.rtbMessage.Controls.Item(index).Tag)
-
-        Return emoticonCode
+        Return CStr(Me.rtbMessage.Controls.Item(index).Tag)
     End Function
 
     Private Sub cbMessageFontName_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbMessageFontName.LostFocus
@@ -381,7 +377,7 @@ Public Class ConversationForm
 
         ' The colour is sent as RRGGBB, e.g. DarkGreen (0, 100, 0) gives "006400".
         Dim colorHex As String = String.Format("{0:X2}{1:X2}{2:X2}", Me.rtbMessage.ForeColor.R, Me.rtbMessage.ForeColor.G, Me.rtbMessage.ForeColor.B)
-        Me._convClient.SendTextMessage(message, Me.rtbMessage.Font.Name, CStr(Me.rtbMessage.Font.Bold), Me.rtbMessage.Font.Italic, Me.rtbMessage.Font.Underline, colorHex)
+        Me._convClient.SendTextMessage(message, Me.rtbMessage.Font.Name, Me.rtbMessage.Font.Bold, Me.rtbMessage.Font.Italic, Me.rtbMessage.Font.Underline, colorHex)
         ' The message is logged locally without waiting for the server. A failed send shows up
         ' later through TextMessageSendFailed.
         WriteTextMessageToLog(Me._contactList.UserContact, message)
