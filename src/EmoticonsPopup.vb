@@ -13,24 +13,24 @@ Public Class EmoticonsPopup
         If flpEmoticons.Controls.Count > 0 Then Exit Sub
         Dim emotSize As Size = Program.EmoticonsSize
         Dim flpPadding As New Padding(2)
-        Dim pbMargin As New Padding(4)
+        Dim pbPadding As New Padding(4)
 
         flpEmoticons.Padding = flpPadding
         ' Grid of 8 columns by 6 rows.
-        Dim config As New Size(8, 6)
+        Dim gridSize As New Size(8, 6)
 
         ' Each cell is the image plus box padding (8) plus box margin (4), and the panel padding
         ' (4) is added once. For a 19×19 image the width is (19+8+4)*8+4 = 252.
         Me.ClientSize = New Size( _
-            ((emotSize.Width + pbMargin.Horizontal + flpPadding.Horizontal) * config.Width) _
+            ((emotSize.Width + pbPadding.Horizontal + flpPadding.Horizontal) * gridSize.Width) _
             + flpEmoticons.Padding.Horizontal, _
-                config.Height * (emotSize.Height + pbMargin.Vertical + flpPadding.Vertical) _
+                gridSize.Height * (emotSize.Height + pbPadding.Vertical + flpPadding.Vertical) _
                 + flpEmoticons.Padding.Vertical)
 
         For Each emotInfo As EmoticonInfo In Program.Emoticons
             Dim pb As New PictureBox
             pb.Margin = flpPadding
-            pb.Padding = pbMargin
+            pb.Padding = pbPadding
             pb.Size = emotSize + New Size(pb.Padding.Horizontal, pb.Padding.Vertical)
             pb.SizeMode = PictureBoxSizeMode.StretchImage
             pb.BorderStyle = BorderStyle.None
