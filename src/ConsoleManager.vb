@@ -6,7 +6,7 @@ Public Class ConsoleManager
         Set(ByVal Value As Point)
             ' Targets this process's console window, so set this only after Create.
             Dim hwnd As IntPtr = WinApi.GetConsoleWindow()
-            WinApi.SetWindowPos(hwnd, IntPtr.Zero, Value.X, Value.Y, 0, 0, 21)
+            WinApi.SetWindowPos(hwnd, IntPtr.Zero, Value.X, Value.Y, 0, 0, WinApi.SWP_NOSIZE Or WinApi.SWP_NOZORDER Or WinApi.SWP_NOACTIVATE)
         End Set
     End Property
 
