@@ -53,9 +53,7 @@ Public Class CustomButton
     ''' measuring 40×13, the result is 44×17.
     ''' </summary>
     Public Overrides Function GetPreferredSize(ByVal proposedSize As System.Drawing.Size) As System.Drawing.Size
-        Dim result As New Size(0, 0)
-
-        result = System.Windows.Forms.TextRenderer.MeasureText(Me.Text, Me.Font)
+        Dim result As Size = System.Windows.Forms.TextRenderer.MeasureText(Me.Text, Me.Font)
         result += New Size(Me.Padding.Horizontal, Me.Padding.Vertical)
 
         Return result

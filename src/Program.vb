@@ -101,9 +101,8 @@ Public NotInheritable Class Program
         If resourceStream Is Nothing Then
             Throw New IOException(String.Format("Cannot find resource stream with name '{0}'.", name))
         Else
-            Dim bitmap As Bitmap = Image.FromStream(resourceStream)
-            Return bitmap
             ' Don't dispose resourceStream because the bitmap needs it.
+            Return Image.FromStream(resourceStream)
         End If
     End Function
 
