@@ -18,7 +18,7 @@ Public Class SignInForm
     End Sub
 
     '''   Properties   '''
-    Public ReadOnly Property ContactPassportName() As String
+    Public ReadOnly Property PassportName() As String
         Get
             Return cbPassportName.Text
         End Get
