@@ -217,7 +217,7 @@ Public Class MainForm
     Private Sub miGroupRename_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miGroupRename.Click
         If Me.cvContacts.SelectedGroup Is Nothing Then Return
 
-        Me.cvContacts.BeginNodeEdit(DirectCast(Me.cvContacts, TreeView).SelectedNode)
+        Me.cvContacts.BeginNodeEdit(Me.cvContacts.SelectedNode)
     End Sub
 
     Private Sub miGroupDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miGroupDelete.Click
